@@ -1,0 +1,10 @@
+''' <summary>
+''' No explicit values are given, so members run 0 to 4 in declared order.
+''' </summary>
+Public Enum SectorPricegGroupTypeEnum
+  PgRemisableIndiv
+  PgRemisableGroup
+  PgNetIndiv
+  PgNetGroup
+  PgOutContract
+End Enum
