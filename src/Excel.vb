@@ -63,14 +63,14 @@ Public Class ExcelApplication
     Public Function IsExcelInstalled() As Boolean
         Dim gReg As New GRegistry()
         Dim s As String = ""
-        gReg.Hkey = GDeclaration.HKEY_REGISTRY.HKEY_LOCAL_MACHINE
+        gReg.Hkey = GBasic.GDeclaration.HKEY_REGISTRY.HKEY_LOCAL_MACHINE
         gReg.Path = "SOFTWARE\Classes\Excel.Application\CurVer"
         Dim key As String = ""
         ' ReadString succeeds only where the Excel COM class is registered. On failure, a global
         ' error is set and False is returned.
         Dim bOK As Boolean = gReg.ReadString(key, s)
         If Not bOK Then
-            UpgradeSupport.GBasicGBGlobal_definst.GB.Error.InitWithString("Microsoft Excel doit être installé sur ce poste pour gérer les suivis", GDeclaration.EErrorLevel.gsbl_Error, "", "", "", "", 0, "")
+            UpgradeSupport.GBasicGBGlobal_definst.GB.Error.InitWithString("Microsoft Excel doit être installé sur ce poste pour gérer les suivis", GBasic.GDeclaration.EErrorLevel.gsbl_Error, "", "", "", "", 0, "")
         End If
         Return bOK
     End Function

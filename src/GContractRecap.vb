@@ -184,7 +184,7 @@ Public Class GContractRecap
             recapBkp.Close()
             Return True
         Catch ex As Exception
-            GICSI.Error_Renamed.Init(MMessage, EGModule.ContractRecap, EContractRecap.EErrFillReportFoot, EErrorLevel.exclamation, "GContractRecap", "FillReportFoot", "", Err.Description, Err.Number, "")
+            GICSI.Error_Renamed.Init(MMessage, GDeclaration.EGICSDomain.EGICSDContractRecap, EContractRecap.EErrFillReportFoot, EErrorLevel.exclamation, "GContractRecap", "FillReportFoot", "", Err.Description, Err.Number, "")
             Return False
         End Try
     End Function
@@ -1051,13 +1051,13 @@ Public Class GContractRecap
             Dim EffectDate As New GBDate
 
             ExcelApplication.Instance.OpenApplication()
-            AdjLabel = MMessage.FindMessage(EGModule.ContractRecap, EContractRecap.EAdjLabel)
+            AdjLabel = MMessage.FindMessage(GDeclaration.EGICSDomain.EGICSDContractRecap, EContractRecap.EAdjLabel)
 
             ok = True
             ' Without a tax code no operation is booked. The workbook is still opened, but the
             ' scan loop is skipped.
             If LORVOTROConfig.Tax.Code.Value = "" Then
-                GICSI.Error_Renamed.Init(MMessage, EGModule.ContractRecap, EContractRecap.ETaxNotFoundInConfig, EErrorLevel.exclamation, "GContractRecap", "MakeAdjustements", "", "", 0, "")
+                GICSI.Error_Renamed.Init(MMessage, GDeclaration.EGICSDomain.EGICSDContractRecap, EContractRecap.ETaxNotFoundInConfig, EErrorLevel.exclamation, "GContractRecap", "MakeAdjustements", "", "", 0, "")
                 ok = False
             End If
             If ok Then

@@ -19,7 +19,7 @@ Public Interface IPriceDataProvider
     ''' ou rien si le calendrier est invalide ou non trouvé..
     ''' </summary>
     ''' 
-    Function GetCalendar(ByVal companyCode As GBString, ByVal code As GBString, ByVal calendarType As GDeclaration.ECalendarType) As GData.GCalendar
+    Function GetCalendar(ByVal companyCode As GBString, ByVal code As GBString, ByVal calendarType As GData.GDeclaration.ECalendarType) As GData.GCalendar
 
 
     ''' <summary>

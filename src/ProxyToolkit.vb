@@ -61,7 +61,7 @@ Public Class CalendarProxy
     ''' too. A calendar missing on its first request is not looked up again while this proxy
     ''' lives.
     ''' </summary>
-    Public Function GetObject(companyCode As GBString, code As GBString, calendarType As GDeclaration.ECalendarType) As GCalendar
+    Public Function GetObject(companyCode As GBString, code As GBString, calendarType As GData.GDeclaration.ECalendarType) As GCalendar
 
         Dim id As String = FormatId(companyCode, code, calendarType)
 
@@ -73,7 +73,7 @@ Public Class CalendarProxy
         Return _index(id)
     End Function
 
-    Public Function Retrieve(companyCode As GBString, code As GBString, calendarType As GDeclaration.ECalendarType) As GCalendar
+    Public Function Retrieve(companyCode As GBString, code As GBString, calendarType As GData.GDeclaration.ECalendarType) As GCalendar
         Dim result As New GCalendar()
         Return If(GD.FindCalendar(companyCode, code, calendarType, result), result, Nothing)
 
@@ -83,7 +83,7 @@ Public Class CalendarProxy
     ''' For company "C1" and code "CAL", the key is "C1-CAL-" followed by the calendar type
     ''' name.
     ''' </summary>
-    Private Function FormatId(companyCode As GBString, code As GBString, calendarType As GDeclaration.ECalendarType) As String
+    Private Function FormatId(companyCode As GBString, code As GBString, calendarType As GData.GDeclaration.ECalendarType) As String
         Return New CalendardIdentifier(companyCode.Value, code.Value, calendarType).ToString
     End Function
 End Class
@@ -96,9 +96,9 @@ Friend Class CalendardIdentifier
 
     Public Code As String
     Public CompanyCode As String
-    Public CalendardType As GDeclaration.ECalendarType
+    Public CalendardType As GData.GDeclaration.ECalendarType
 
-    Public Sub New(companyCode As String, code As String, calendardType As GDeclaration.ECalendarType)
+    Public Sub New(companyCode As String, code As String, calendardType As GData.GDeclaration.ECalendarType)
         Me.CompanyCode = companyCode
         Me.Code = code
         Me.CalendardType = calendardType
@@ -124,9 +124,9 @@ Friend Class PeriodTypeIdentifier
     Public CompanyCode As String
     Public Code As String
     Public CalendardCode As String
-    Public CalendardType As GDeclaration.ECalendarType
+    Public CalendardType As GData.GDeclaration.ECalendarType
 
-    Public Sub New(companyCode As String, code As String, calendardCode As String, calendardType As GDeclaration.ECalendarType)
+    Public Sub New(companyCode As String, code As String, calendardCode As String, calendardType As GData.GDeclaration.ECalendarType)
         Me.Code = code
         Me.CompanyCode = companyCode
         Me.CalendardType = calendardType
@@ -223,7 +223,7 @@ Friend Class PeriodTypeProxy
                         Dim periodType = New GPeriodType()
 
                         periodType.Calendar_Code.SQLToVB(req.rdoColumns("Calendar_Code").Value)
-                        periodType.Calendar_Type = CType(req.rdoColumns("Calendar_Type").Value, GDeclaration.ECalendarType)
+                        periodType.Calendar_Type = CType(req.rdoColumns("Calendar_Type").Value, GData.GDeclaration.ECalendarType)
                         periodType.Code.SQLToVB(req.rdoColumns("Code").Value)
                         periodType.CompanyCode.SQLToVB(req.rdoColumns("CompanyCode").Value)
                         periodType.Label.SQLToVB(req.rdoColumns("Label").Value)
