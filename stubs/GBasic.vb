@@ -68,7 +68,6 @@ Namespace GBasic
         End Function
 
         Public Function Init(withDatabase As Boolean) As Boolean
-            _error = New GError()
             If String.IsNullOrEmpty(GPath) OrElse Not Directory.Exists(GPath) Then
                 ErrorInitMessage(MessageForInit(EInitMessages.egbmMisingorIncorrect) & " GPATH", "GGBasic", "Init", "")
                 Return False
@@ -230,7 +229,7 @@ Namespace GBasic
         End Function
 
         Public Sub SQLToVB(value As Object)
-            Value = ConvertFromSQL(value)
+            Me.Value = ConvertFromSQL(value)
         End Sub
 
         Public Shared Function ConvertFromSQL(value As Object) As String
@@ -594,7 +593,7 @@ Namespace GBasic
         End Property
     End Class
 
-    ''' <summary>An ini file: [Section] then Key=Value lines; ';' starts a comment.</summary>
+    ''' <summary>An ini file: [Section] then Key=Value lines; ';' starts a comment; %VAR% is expanded.</summary>
     Public Class GConfig
         Private ReadOnly _values As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase)
 
@@ -615,7 +614,10 @@ Namespace GBasic
         End Sub
 
         Public Function ReadString(section As String, key As String, defaultValue As String, ByRef value As String, showError As Boolean) As Boolean
-            If _values.TryGetValue(section & "|" & key, value) AndAlso value <> "" Then Return True
+            If _values.TryGetValue(section & "|" & key, value) AndAlso value <> "" Then
+                value = Environment.ExpandEnvironmentVariables(value)
+                Return True
+            End If
             value = defaultValue
             Return False
         End Function

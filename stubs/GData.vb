@@ -238,7 +238,6 @@ Namespace GData
             If rs Is Nothing Then Return False
             group.CompanyCode = Text(rs, "CompanyCode")
             group.Code = Text(rs, "Code")
-            group.Label = Text(rs, "Label")
             Return True
         End Function
 
@@ -261,9 +260,6 @@ Namespace GData
         Public Function FindInfoListItem(companyCode As GBString, infoListCode As GBString, code As GBString, item As GInfoListItem) As Boolean
             Dim rs = FirstRow("SELECT * FROM InfoListItem WHERE CompanyCode=@p0 AND InfoList_Code=@p1 AND Code=@p2", companyCode.Value, infoListCode.Value, code.Value)
             If rs Is Nothing Then Return False
-            item.CompanyCode = Text(rs, "CompanyCode")
-            item.Code = Text(rs, "Code")
-            item.Label = Text(rs, "Label")
             Return True
         End Function
 
@@ -528,7 +524,6 @@ Namespace GData
     Public Class GGroup
         Public CompanyCode As New GBString()
         Public Code As New GBString()
-        Public Label As New GBString()
 
         Public Shared Function MakeItemList(company As GCompany, type As GDeclaration.EGroupTypeCode) As GItemList
             Return MakeList("SELECT Code, CompanyCode, Label FROM Groups WHERE CompanyCode=@p0 AND Type=@p1 ORDER BY Code", company.Code.Value, GD.GetGroupTypeCode(type).Value)
@@ -553,9 +548,6 @@ Namespace GData
     End Class
 
     Public Class GInfoListItem
-        Public CompanyCode As New GBString()
-        Public Code As New GBString()
-        Public Label As New GBString()
     End Class
 
     Public Class GDataProxy
