@@ -522,7 +522,7 @@ Public Class GContractFollowup
                  SectorColumnEnum.NonContractuel
 
                 Dim ref As GBDouble
-                Dim tck As GTicket = GDataProxy.GetTicket(GGlobal.GICSI.Company.Code, tckCode, usage)
+                Dim tck As GTicket = GDataProxy.GetTicket(GGlobal.GICSI.Company.Code, tckCode, minUnit)
                 ref = priceCalculator.CalculatePrice(tck, usage, startValidityDate)
                 ' A missing public price leaves the reference at 0 instead of failing the
                 ' period.

@@ -147,7 +147,7 @@ Namespace C1.Win.C1TrueDBGrid
     Public Class C1TrueDBGrid
         Inherits DataGridView
 
-        Private Const ColumnCount As Integer = 4
+        Private Const GridColumnCount As Integer = 4
         Private ReadOnly _columns As C1DataColumnCollection
         Private ReadOnly _splits As New List(Of Split)
 
@@ -161,10 +161,10 @@ Namespace C1.Win.C1TrueDBGrid
             Me.ReadOnly = True
             AllowUserToAddRows = False
             RowHeadersVisible = False
-            For i = 0 To ColumnCount - 1
+            For i = 0 To GridColumnCount - 1
                 MyBase.Columns.Add(New DataGridViewTextBoxColumn With {.DataPropertyName = CStr(i), .Name = "Column" & i, .SortMode = DataGridViewColumnSortMode.NotSortable})
             Next
-            MyBase.Columns(ColumnCount - 1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
+            MyBase.Columns(GridColumnCount - 1).AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill
             _columns = New C1DataColumnCollection(Me)
             _splits.Add(New Split(Me))
         End Sub

@@ -41,7 +41,7 @@ Namespace Microsoft.Office.Interop.Excel
     Friend Module ExcelLog
         Friend Function Folder() As String
             Dim path = Environment.GetEnvironmentVariable("GPATH")
-            Return If(String.IsNullOrEmpty(path), IO.Path.GetTempPath(), path)
+            Return If(String.IsNullOrEmpty(path), System.IO.Path.GetTempPath(), path)
         End Function
 
         Friend Sub Write(text As String)
@@ -332,7 +332,7 @@ Namespace Microsoft.Office.Interop.Excel
         End Property
 
         Private Function FromReference(reference As String) As Range
-            Dim area As New AreaReference(reference)
+            Dim area As New AreaReference(reference, NPOI.SS.SpreadsheetVersion.EXCEL97)
             Return New Range(Me, area.FirstCell.Row + 1, area.FirstCell.Col + 1, area.LastCell.Row + 1, area.LastCell.Col + 1)
         End Function
 

@@ -411,11 +411,10 @@ Namespace GData
 
         ''' <summary>The period type of the period that covers the date.</summary>
         Public Function FindPeriodType(atDate As GBDate, periodType As GPeriodType) As Boolean
-            Dim day = atDate.Value.ToString("yyyy-MM-dd HH:mm:ss")
             Dim rs = FirstRow("SELECT PT.* FROM PeriodType PT, Period P WHERE P.CompanyCode=@p0 AND P.Calendar_Code=@p1 AND P.Calendar_Type=@p2" &
-                              " AND P.StartDate<=@p3 AND P.EndDate>=@p4 AND PT.CompanyCode=P.CompanyCode AND PT.Calendar_Code=P.Calendar_Code" &
+                              " AND P.StartDate<=@p3 AND P.EndDate>=@p3 AND PT.CompanyCode=P.CompanyCode AND PT.Calendar_Code=P.Calendar_Code" &
                               " AND PT.Calendar_Type=P.Calendar_Type AND PT.Code=P.PeriodType_Code ORDER BY P.StartDate",
-                              CompanyCode.Value, Code.Value, CInt([CType]), day, atDate.Value.Date.ToString("yyyy-MM-dd HH:mm:ss"))
+                              CompanyCode.Value, Code.Value, CInt([CType]), atDate.Value.ToString("yyyy-MM-dd HH:mm:ss"))
             If rs Is Nothing Then Return False
             periodType.Fill(rs)
             Return True

@@ -9,7 +9,6 @@ Public Class StartTests
         Assert.True(TestHost.Start("C1", component))
 
         Dim config = GGlobal.LORVOTROConfig
-        Dim rsd As GMDBResultSet = Nothing : Dim n As Long
         Assert.Equal("Domaine des Trois Sommets", component.Company.Name.Value)
         Assert.Equal({"STA", "VAL", "TRV"}, {config.Sector1.Code.Value, config.Sector2.Code.Value, config.Sector3.Code.Value})
         Assert.Equal("SAI", config.Calendar.PeriodType_Code.Value)
