@@ -1,5 +1,5 @@
 ' Stand-in for the suite's GXComboBox control: a drop-down list of GItem (code and label) whose
-' Text is the selected item's code. Written from the component's calls; not the suite's code.
+' Text is the selected item's code; Change is raised whenever the selection changes. Written from the component's calls; not the suite's code.
 Imports System.ComponentModel
 Imports GBasic
 
@@ -16,7 +16,7 @@ Namespace GXComboBox
         Public Sub New()
             Controls.Add(_combo)
             Height = _combo.Height
-            AddHandler _combo.SelectionChangeCommitted, Sub(s, e) RaiseEvent Change(Me, EventArgs.Empty)
+            AddHandler _combo.SelectedIndexChanged, Sub(s, e) RaiseEvent Change(Me, EventArgs.Empty)
         End Sub
 
         Public Property FontSize As Short

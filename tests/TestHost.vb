@@ -63,3 +63,16 @@ Friend Module TestHost
         Return component.Init(New GBString(company))
     End Function
 End Module
+
+''' <summary>Runs an action inside the next modal window's message loop, once it is shown.</summary>
+Friend Module UiDriver
+    Friend Sub WhenShown(action As Action)
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 200}
+        AddHandler timer.Tick, Sub(s, e)
+                                   timer.Stop()
+                                   action()
+                                   timer.Dispose()
+                               End Sub
+        timer.Start()
+    End Sub
+End Module
