@@ -64,7 +64,6 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
             Set(value As Boolean)
                 _visible = value
-                If value Then ExcelLog.Write("Window visible: " & _name)
             End Set
         End Property
 

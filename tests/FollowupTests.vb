@@ -81,6 +81,25 @@ Public Class FollowupTests
     End Sub
 
     <Fact>
+    Public Sub ShowAndPrintGoThroughExcel()
+        Dim component As GWelmeTec = Nothing
+        Assert.True(TestHost.Start("C1", component))
+        Assert.True(Fill("CE001"))
+        Dim log = Path.Combine(TestHost.GPath(), "Excel.log")
+        Dim printed = Path.Combine(TestHost.GPath(), "Print", "CE001.txt")
+        File.Delete(log)
+        File.Delete(printed)
+        ExcelApplication.Instance.OpenApplication()
+        Assert.True(New GContractFollowup(New GBString("CE001")).ShowSheet())
+        Assert.True(New GContractFollowup(New GBString("CE001")).PrintSheet())
+        ExcelApplication.Instance.QuitApplication()
+
+        Assert.Contains("Shown: " & PathToolkit.Instance.GetIndivPath("CE001"), File.ReadAllText(log))
+        Assert.Contains("CE Industries Réunies (CE001)", File.ReadAllText(printed))
+        component.DisconnectDB()
+    End Sub
+
+    <Fact>
     Public Sub RunAutoFollowUpIsRefusedOutsideTheCurrentSeason()
         Dim component As GWelmeTec = Nothing
         Assert.True(TestHost.Start("C1", component))

@@ -37,6 +37,7 @@ Friend Module TestHost
             Next
             Execute("Suite.db", File.ReadAllText(Path.Combine(Root, "stubs", "host.sql")))
             Execute("WelmeTec.db", File.ReadAllText(Path.Combine(Root, "src", "WelmeTec.sql")) & File.ReadAllText(Path.Combine(Root, "stubs", "welmetec-sample.sql")))
+            Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\Classes\Excel.Application\CurVer").SetValue("", "Excel.Application.16")
             Environment.SetEnvironmentVariable("GPATH", _gpath)
             Environment.SetEnvironmentVariable("G7PATH", g7path)
         End If
@@ -75,4 +76,22 @@ Friend Module UiDriver
                                End Sub
         timer.Start()
     End Sub
+
+    ''' <summary>
+    ''' Until the returned timer is stopped, accepts each dialog that opens over
+    ''' <paramref name="owner"/> (its OK button, or OK for a message box).
+    ''' </summary>
+    Friend Function AcceptDialogs(owner As System.Windows.Forms.Form) As System.Windows.Forms.Timer
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 300}
+        AddHandler timer.Tick, Sub(s, e)
+                                   For Each open As System.Windows.Forms.Form In System.Windows.Forms.Application.OpenForms
+                                       If open IsNot owner AndAlso open.Visible AndAlso open.Modal Then
+                                           If open.AcceptButton IsNot Nothing Then open.AcceptButton.PerformClick() Else open.DialogResult = System.Windows.Forms.DialogResult.OK
+                                           Return
+                                       End If
+                                   Next
+                               End Sub
+        timer.Start()
+        Return timer
+    End Function
 End Module
