@@ -525,7 +525,8 @@ Namespace Microsoft.Office.Interop.Excel
         Public Function Insert(Optional shift As Object = Nothing, Optional copyOrigin As Object = Nothing) As Object
             Dim source = Worksheet.Workbook.Application.ClipboardSource
             Dim count = If(source Is Nothing, LastRow - FirstRow + 1, source.LastRow - source.FirstRow + 1)
-            If FirstRow - 1 <= Sheet.LastRowNum Then Sheet.ShiftRows(FirstRow - 1, Sheet.LastRowNum, count, True, False)
+            If Sheet.GetRow(FirstRow - 1) Is Nothing Then Sheet.CreateRow(FirstRow - 1)
+            Sheet.ShiftRows(FirstRow - 1, Sheet.LastRowNum, count, True, False)
             If source IsNot Nothing Then
                 Dim sourceFirst = source.FirstRow
                 If source.Worksheet.Index = Worksheet.Index AndAlso sourceFirst >= FirstRow Then sourceFirst += count
