@@ -37,7 +37,11 @@ Friend Module TestHost
             Next
             Execute("Suite.db", File.ReadAllText(Path.Combine(Root, "stubs", "host.sql")))
             Execute("WelmeTec.db", File.ReadAllText(Path.Combine(Root, "src", "WelmeTec.sql")) & File.ReadAllText(Path.Combine(Root, "stubs", "welmetec-sample.sql")))
-            Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\Classes\Excel.Application\CurVer").SetValue("", "Excel.Application.16")
+            ' The Excel stand-in's registration, as the start command makes it (needs write access).
+            Try
+                Microsoft.Win32.Registry.LocalMachine.CreateSubKey("SOFTWARE\Classes\Excel.Application\CurVer").SetValue("", "Excel.Application.16")
+            Catch ex As Exception When TypeOf ex Is UnauthorizedAccessException OrElse TypeOf ex Is IOException
+            End Try
             Environment.SetEnvironmentVariable("GPATH", _gpath)
             Environment.SetEnvironmentVariable("G7PATH", g7path)
         End If
