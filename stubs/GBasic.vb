@@ -116,7 +116,7 @@ Namespace GBasic
         End Function
 
         ''' <summary>Start date, end date and label of the season that Suite.ini names ([Season] Active).</summary>
-        Private Function ActiveSeason(ByRef startDate As Date, ByRef endDate As Date, ByRef label As String) As Boolean
+        Friend Function ActiveSeason(ByRef startDate As Date, ByRef endDate As Date, ByRef label As String) As Boolean
             Dim code As String = ""
             If _suiteIni Is Nothing OrElse Not _suiteIni.ReadString("Season", "Active", "", code, False) Then Return False
             Dim db = SuiteDB()
@@ -233,7 +233,7 @@ Namespace GBasic
         End Sub
 
         Public Shared Function ConvertFromSQL(value As Object) As String
-            If TypeOf value Is GMDBColumn Then value = DirectCast(value, GMDBColumn).Value
+            value = GMDBColumn.Unwrap(value)
             If value Is Nothing OrElse IsDBNull(value) Then Return ""
             Return CStr(value)
         End Function
@@ -268,7 +268,7 @@ Namespace GBasic
         End Property
 
         Public Shared Function ConvertDateFromSQL(value As Object) As Date
-            If TypeOf value Is GMDBColumn Then value = DirectCast(value, GMDBColumn).Value
+            value = GMDBColumn.Unwrap(value)
             If value Is Nothing OrElse IsDBNull(value) Then Return Date.MinValue
             If TypeOf value Is Date Then Return CDate(value)
             Return Date.Parse(CStr(value), Globalization.CultureInfo.InvariantCulture)
@@ -294,7 +294,7 @@ Namespace GBasic
         End Function
 
         Public Sub SQLToVB(value As Object)
-            If TypeOf value Is GMDBColumn Then value = DirectCast(value, GMDBColumn).Value
+            value = GMDBColumn.Unwrap(value)
             If value Is Nothing OrElse IsDBNull(value) Then
                 _value = 0
                 _isNull = True
@@ -308,7 +308,7 @@ Namespace GBasic
         Public Property Value As Boolean
 
         Public Sub SQLToVB(value As Object)
-            If TypeOf value Is GMDBColumn Then value = DirectCast(value, GMDBColumn).Value
+            value = GMDBColumn.Unwrap(value)
             If value Is Nothing OrElse IsDBNull(value) Then
                 Me.Value = False
             ElseIf TypeOf value Is String Then
@@ -548,6 +548,11 @@ Namespace GBasic
         Friend Sub New(value As Object)
             Me.Value = value
         End Sub
+
+        ''' <summary>The value of a column object, or the value itself.</summary>
+        Friend Shared Function Unwrap(value As Object) As Object
+            Return If(TypeOf value Is GMDBColumn, DirectCast(value, GMDBColumn).Value, value)
+        End Function
     End Class
 
     ''' <summary>A read result held in memory; columns are found by name, case aside.</summary>

@@ -295,23 +295,20 @@ Namespace GData
     Public Class GDConfigData
         Public ReadOnly Property StartDate As GBDate
             Get
-                Return SeasonDate("StartDate")
+                Return SeasonDate(True)
             End Get
         End Property
 
         Public ReadOnly Property EndDate As GBDate
             Get
-                Return SeasonDate("EndDate")
+                Return SeasonDate(False)
             End Get
         End Property
 
-        Private Function SeasonDate(column As String) As GBDate
-            Dim code As String = ""
-            Dim ini As New GConfig()
-            ini.Init(IO.Path.Combine(IO.Path.Combine(GB.GPath, "INI"), "Suite.ini"))
-            ini.ReadString("Season", "Active", "", code, False)
-            Dim rs = FirstRow("SELECT " & column & " AS D FROM Season WHERE Code=@p0", code)
-            Return New GBDate(If(rs Is Nothing, Date.Today, GBDate.ConvertDateFromSQL(rs.rdoColumns("D").Value)))
+        Private Function SeasonDate(start As Boolean) As GBDate
+            Dim startDate, endDate As Date, label As String = ""
+            If Not GB.ActiveSeason(startDate, endDate, label) Then Return New GBDate(Date.Today)
+            Return New GBDate(If(start, startDate, endDate))
         End Function
     End Class
 
