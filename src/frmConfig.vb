@@ -75,7 +75,7 @@ Friend Class frmConfig
 
             ' Sectors stay editable only while both the company directory and the company model
             ' directory are empty.
-            Dim sectorUpdateControl As Boolean = PathToolkit.Instance().IsCompanyDirectoryEmpty() And PathToolkit.Instance().IsCompanyModelDirectoryEmpty()
+            Dim sectorUpdateControl As Boolean = Not PathToolkit.Instance().IsCompanyDirectoryEmpty() And Not PathToolkit.Instance().IsCompanyModelDirectoryEmpty()
             GCmbSector1.GEnabled = sectorUpdateControl
             GCmbSector2.GEnabled = sectorUpdateControl
             GCmbSector3.GEnabled = sectorUpdateControl

@@ -219,9 +219,46 @@ Namespace C1.Win.C1TrueDBGrid
             If Rows.Count > 0 Then CurrentCell = Rows(0).Cells(0)
         End Sub
 
+        Private _inMouseDown, _rowColChanged As Boolean
+
+        ''' <summary>
+        ''' Ctrl+click toggles the clicked row and keeps the others; RowColChange is raised once the
+        ''' click's selection is done.
+        ''' </summary>
+        Protected Overrides Sub OnMouseDown(e As MouseEventArgs)
+            ' Mono's bound grid clears the selection when a click moves the list position, so the
+            ' rows selected before a Ctrl+click are put back.
+            Dim clicked = HitTest(e.X, e.Y).RowIndex
+            Dim toggle = (ModifierKeys And Keys.Control) = Keys.Control AndAlso clicked >= 0
+            Dim kept As New List(Of Integer)
+            For Each row As DataGridViewRow In SelectedRows
+                kept.Add(row.Index)
+            Next
+            _inMouseDown = True
+            Try
+                MyBase.OnMouseDown(e)
+            Finally
+                _inMouseDown = False
+            End Try
+            If toggle Then
+                For Each index In kept
+                    Rows(index).Selected = True
+                Next
+                Rows(clicked).Selected = Not kept.Contains(clicked)
+            End If
+            If _rowColChanged Then
+                _rowColChanged = False
+                RaiseEvent RowColChange(Me, New RowColChangeEventArgs())
+            End If
+        End Sub
+
         Protected Overrides Sub OnCurrentCellChanged(e As EventArgs)
             MyBase.OnCurrentCellChanged(e)
-            RaiseEvent RowColChange(Me, New RowColChangeEventArgs())
+            If _inMouseDown Then
+                _rowColChanged = True
+            Else
+                RaiseEvent RowColChange(Me, New RowColChangeEventArgs())
+            End If
         End Sub
 
         Protected Overrides Sub OnSelectionChanged(e As EventArgs)

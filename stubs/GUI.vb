@@ -60,7 +60,7 @@ Namespace GUI
         End Property
 
         ''' <summary>A dialog with OK and Cancel around <paramref name="body"/>; True on OK.</summary>
-        Private Shared Function RunDialog(title As String, prompt As String, body As Control, icon As Icon) As Boolean
+        Private Shared Function RunDialog(title As String, prompt As String, body As Control, icon As Icon, Optional accept As Func(Of Boolean) = Nothing) As Boolean
             Using dlg As New Form()
                 dlg.Text = title
                 dlg.FormBorderStyle = FormBorderStyle.FixedDialog
@@ -77,6 +77,8 @@ Namespace GUI
                 dlg.Controls.AddRange(New Control() {label, body, ok, cancel})
                 dlg.AcceptButton = ok
                 dlg.CancelButton = cancel
+                ' OK closes the dialog only once accept agrees.
+                If accept IsNot Nothing Then AddHandler dlg.FormClosing, Sub(sender, e) e.Cancel = dlg.DialogResult = DialogResult.OK AndAlso Not accept()
                 Return dlg.ShowDialog() = DialogResult.OK
             End Using
         End Function
@@ -101,11 +103,19 @@ Namespace GUI
 
         ''' <summary>Asks a date between the bounds; sets <paramref name="cancel"/> when the user cancels.</summary>
         Public Sub AskDate(value As GBDate, minimum As GBDate, maximum As GBDate, cancel As GBBoolean, prompt As String, title As String)
+            ' The bounds are checked on OK: Mono's picker throws from its key handlers when a typed
+            ' date leaves MinDate/MaxDate.
+            Dim first = minimum.Value.Date, last = maximum.Value.Date
             Dim picker As New DateTimePicker With {.Format = DateTimePickerFormat.Short, .Name = "date"}
-            picker.MinDate = minimum.Value.Date
-            picker.MaxDate = maximum.Value.Date
-            picker.Value = If(value.Value.Date < picker.MinDate, picker.MinDate, If(value.Value.Date > picker.MaxDate, picker.MaxDate, value.Value.Date))
-            cancel.Value = Not RunDialog(title, prompt, picker, Nothing)
+            picker.Value = If(value.Value.Date < first, first, If(value.Value.Date > last, last, value.Value.Date))
+            cancel.Value = Not RunDialog(title, prompt, picker, Nothing,
+                                         Function()
+                                             If picker.Value.Date >= first AndAlso picker.Value.Date <= last Then Return True
+                                             MsgBox(String.Format("La date doit être comprise entre le {0:d} et le {1:d}.", first, last), MsgBoxStyle.Exclamation, title)
+                                             ' Without a window manager the message box leaves no control with the keyboard.
+                                             picker.Focus()
+                                             Return False
+                                         End Function)
             If Not cancel.Value Then value.Value = picker.Value.Date
         End Sub
 

@@ -14,6 +14,8 @@ Public Class ConfigTests
     Public Sub Dispose() Implements IDisposable.Dispose
         TestHost.Execute("WelmeTec.db", "DELETE FROM Config; DELETE FROM GenericItem; DELETE FROM ContractCustomerType; " & File.ReadAllText(Path.Combine(TestHost.Root, "stubs", "welmetec-sample.sql")))
         _component.DisconnectDB()
+        ' The follow-ups written under the changed configuration go too.
+        If Directory.Exists(PathToolkit.Instance.CompanyDirectory) Then Directory.Delete(PathToolkit.Instance.CompanyDirectory, True)
     End Sub
 
     Private Shared Function Cashier(code As String) As GCashier
@@ -25,8 +27,13 @@ Public Class ConfigTests
 
     <Fact>
     Public Sub OkSavesTheDialogValuesAndLoadGivesThemBack()
+        If Directory.Exists(PathToolkit.Instance.CompanyDirectory) Then Directory.Delete(PathToolkit.Instance.CompanyDirectory, True)
         Dim frm As New frmConfig()
+        Dim sectorsEditable As New List(Of Boolean)
         UiDriver.WhenShown(Sub()
+                               sectorsEditable.Add(frm.GCmbSector1.GEnabled)
+                               frm.GCmbSector1.Text = "VAL"
+                               frm.GCmbSector2.Text = "STA"
                                frm.GcmbAdjustTax.Text = "TVA20"
                                frm.GCmbPublicPriceGroup.Text = "DEF"
                                frm.pgNetGroupSelector.Items.Add(New GItem("BAS", "C1", "Tarif de base"))
@@ -41,11 +48,21 @@ Public Class ConfigTests
         Assert.True(saved.Load(New GBString("C1")))
         Assert.Equal("TVA20", saved.Tax.Code.Value)
         Assert.Equal("DEF", saved.PublicPriceGroup.Code.Value)
-        Assert.Equal("STA", saved.Sector1.Code.Value)
+        Assert.Equal({"VAL", "STA"}, {saved.Sector1.Code.Value, saved.Sector2.Code.Value})
         Assert.Equal(SectorPricegGroupTypeEnum.PgNetGroup, saved.SectorPriceGroups("C1-BAS").Type)
         Assert.Equal(6, saved.SectorPriceGroups.Count)
         Assert.True(saved.CCTypeList.ExistItem("C1-AG"))
         Assert.Equal("HC", saved.OutContractGroup.Code.Value)
+
+        ' Once a follow-up exists, the sectors are locked.
+        Assert.True(_component.RunAutoFollowUp())
+        frm = New frmConfig()
+        UiDriver.WhenShown(Sub()
+                               sectorsEditable.Add(frm.GCmbSector1.GEnabled)
+                               frm.Close()
+                           End Sub)
+        frm.ShowMe(Cashier("ADMIN"))
+        Assert.Equal({True, False}, sectorsEditable)
     End Sub
 
     <Fact>
