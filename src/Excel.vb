@@ -57,6 +57,8 @@ Public Class ExcelApplication
                 GC.WaitForPendingFinalizers()
             End If
         Catch ex As Exception
+            ' A failed quit still drops the instance, so OpenApplication starts a new one.
+            _xls = Nothing
         End Try
     End Sub
 
@@ -165,7 +167,7 @@ Public Class ExcelWorkSheet
         Return _wrkSheet.Cells(row, column)
     End Function
 
-    Public Function FindRow(data As String, myRange As String) As Short
+    Public Function FindRow(data As String, myRange As String) As Integer
         Try
             ' xlPart matches substrings, so "12" also finds "2012". When nothing matches, Find
             ' returns Nothing, reading Row throws, and -1 is returned.

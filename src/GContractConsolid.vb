@@ -54,6 +54,7 @@ Public Class GContractConsolid
         Dim Period As GPeriod
         Dim i As Short
         Dim Columns As Integer
+        Dim stamping As Boolean
 
         OpenConsolid = True
 
@@ -69,6 +70,8 @@ Public Class GContractConsolid
             If OpenConsolid Then
                 OpenConsolid = GB.CopyFile(GetGlobalModel(), GetCompanyModelPath, True)
                 If OpenConsolid Then
+                    stamping = True
+                    xlsWrkB = Nothing
                     xls.Application.Workbooks.Open(GetCompanyModelPath)
                     xlsWrkB = xls.Application.ActiveWorkbook
                     xlsWrkB.Worksheets(1).Range("companyName").value = GICSI.Company.Name.Value
@@ -89,6 +92,7 @@ Public Class GContractConsolid
                     Next Period
                     xlsWrkB.Save()
                     xlsWrkB.Close()
+                    stamping = False
                 End If
             End If
         End If
@@ -96,6 +100,8 @@ Public Class GContractConsolid
             ' Every fill starts from a fresh copy of the company template, which overwrites the
             ' previous Consolid.xls.
             OpenConsolid = GB.CopyFile(GetCompanyModelPath, GetConsolidPath, True)
+        End If
+        If OpenConsolid Then
             xls.Application.Workbooks.Open(GetConsolidPath)
             xlsWrkB = xls.Application.ActiveWorkbook
             If ShowExcel Then
@@ -105,6 +111,13 @@ Public Class GContractConsolid
         End If
 
 Fin:
+        ' A company template whose stamping failed is closed and removed, so the next run builds
+        ' it again.
+        If stamping Then
+            On Error Resume Next
+            xlsWrkB.Close(False)
+            Kill(GetCompanyModelPath)
+        End If
         Exit Function
 
 GestErr:
@@ -134,57 +147,61 @@ GestErr:
         FillCustomers = GD.ExecuteQueryWithResult(Sql, r, i)
         If FillCustomers Then
             RaiseEvent InitProgress(i)
-            Do While Not r.EOF
-                CCu.Code.SQLToVB(r.rdoColumns("Code").Value)
-                CCu.Nationality.SQLToVB(r.rdoColumns("Nationality").Value)
-                CCu.Name.SQLToVB(r.rdoColumns("Name").Value)
-                RaiseEvent ChangeStatusEvent(CCu.Name.Value)
-                RaiseEvent ProgressEvent()
-                Cp = GContractFollowup.ExistFollowUp(CCu.Code.Value)
-                If Cp Then openTOSheet(CCu.Code.Value)
-                xlsWrkB.Worksheets(1).Range("lastCustomer").Copy()
-                ' The template row is copied and inserted above itself, so the new customer row
-                ' sits at Offset(-1) while lastCustomer stays last as the template for the next
-                ' customer.
-                xlsWrkB.Worksheets(1).Range("lastCustomer").Insert(Shift:=Excel.XlDirection.xlDown)
-                With xlsWrkB.Worksheets(1).Range("lastCustomer").Offset(-1, 0)
-                    .Cells(2).value = CCu.Code.Value
-                    .Cells(3).value = CCu.Nationality.Value
-                    .Cells(5).value = CCu.Name.Value
-                    If Cp Then
-                        .Cells(1).value = "I"
-                        .Cells(4).value = wshTO.Range("Rule").Value
-                        ' The two figures for each period are read from the two columns just left
-                        ' of pax11 on the follow-up sheet.
-                        L = wshTO.Range("pax11").Column - 2
-                        k = L + 1
-                        ' c is the distance from the row's first column to periodCodes, so
-                        ' .Cells(c + h) lands under the h-th period code; with the row at column 1
-                        ' and periodCodes at 7, h = 1 writes cell 7.
-                        c = CInt(xlsWrkB.Worksheets(1).Range("periodCodes").Column - .Column)
-                        For h = 1 To xlsWrkB.Worksheets(1).Range("periodCodes").Columns.Count
-                            Pc = CStr(CType(xlsWrkB.Worksheets(1).Range("periodCodes").Cells(h), Excel.Range).Value)
-                            If Not String.IsNullOrEmpty(Pc) Then
-                                ' A period code missing from the follow-up sheet (-1) leaves that
-                                ' customer's period cells as copied from the template.
-                                m = FindRow(Pc, wshTO, "periodCodes")
-                                If m <> -1 Then
-                                    .Cells(c + h).value = CType(wshTO.Cells(m, L), Excel.Range).Value
-                                    .Cells(c + h + 1).value = CType(wshTO.Cells(m, k), Excel.Range).Value
+            Try
+                Do While Not r.EOF
+                    CCu.Code.SQLToVB(r.rdoColumns("Code").Value)
+                    CCu.Nationality.SQLToVB(r.rdoColumns("Nationality").Value)
+                    CCu.Name.SQLToVB(r.rdoColumns("Name").Value)
+                    RaiseEvent ChangeStatusEvent(CCu.Name.Value)
+                    RaiseEvent ProgressEvent()
+                    Cp = GContractFollowup.ExistFollowUp(CCu.Code.Value)
+                    ' A follow-up that fails to open is taken as missing.
+                    If Cp Then Cp = openTOSheet(CCu.Code.Value)
+                    xlsWrkB.Worksheets(1).Range("lastCustomer").Copy()
+                    ' The template row is copied and inserted above itself, so the new customer row
+                    ' sits at Offset(-1) while lastCustomer stays last as the template for the next
+                    ' customer.
+                    xlsWrkB.Worksheets(1).Range("lastCustomer").Insert(Shift:=Excel.XlDirection.xlDown)
+                    With xlsWrkB.Worksheets(1).Range("lastCustomer").Offset(-1, 0)
+                        .Cells(2).value = CCu.Code.Value
+                        .Cells(3).value = CCu.Nationality.Value
+                        .Cells(5).value = CCu.Name.Value
+                        If Cp Then
+                            .Cells(1).value = "I"
+                            .Cells(4).value = wshTO.Range("Rule").Value
+                            ' The two figures for each period are read from the two columns just left
+                            ' of pax11 on the follow-up sheet.
+                            L = wshTO.Range("pax11").Column - 2
+                            k = L + 1
+                            ' c is the distance from the row's first column to periodCodes, so
+                            ' .Cells(c + h) lands under the h-th period code; with the row at column 1
+                            ' and periodCodes at 7, h = 1 writes cell 7.
+                            c = CInt(xlsWrkB.Worksheets(1).Range("periodCodes").Column - .Column)
+                            For h = 1 To xlsWrkB.Worksheets(1).Range("periodCodes").Columns.Count
+                                Pc = CStr(CType(xlsWrkB.Worksheets(1).Range("periodCodes").Cells(h), Excel.Range).Value)
+                                If Not String.IsNullOrEmpty(Pc) Then
+                                    ' A period code missing from the follow-up sheet (-1) leaves that
+                                    ' customer's period cells as copied from the template.
+                                    m = FindRow(Pc, wshTO, "periodCodes")
+                                    If m <> -1 Then
+                                        .Cells(c + h).value = CType(wshTO.Cells(m, L), Excel.Range).Value
+                                        .Cells(c + h + 1).value = CType(wshTO.Cells(m, k), Excel.Range).Value
+                                    End If
                                 End If
-                            End If
-                        Next h
+                            Next h
+                        End If
+                    End With
+                    If Cp Then
+                        ' The follow-up workbook is taken to be the second open workbook, and it is
+                        ' closed without saving.
+                        xls.Application.Workbooks(2).Close(False)
+                        wshTO = Nothing
                     End If
-                End With
-                If Cp Then
-                    ' The follow-up workbook is taken to be the second open workbook, and it is
-                    ' closed without saving.
-                    xls.Application.Workbooks(2).Close(False)
-                    wshTO = Nothing
-                End If
-                r.MoveNext()
-            Loop
-            r.Close()
+                    r.MoveNext()
+                Loop
+            Finally
+                r.Close()
+            End Try
             ' The template row is removed only after the loop, so with no customers the sheet ends
             ' with no customer rows.
             xlsWrkB.Worksheets(1).Range("lastCustomer").EntireRow.Delete()

@@ -317,8 +317,8 @@ Public Class GContractFollowup
                 Dim wb As ExcelWorkBook = ExcelApplication.Instance.OpenWorkBook(PathToolkit.Instance.GetIndivPath(ContractCustomer.Code.Value))
                 If wb IsNot Nothing Then
                     wb.Print()
+                    wb.Close()
                 End If
-                wb.Close()
             End If
             ' Having no follow-up workbook is not an error. Nothing is printed and True is
             ' returned.
@@ -354,6 +354,7 @@ Public Class GContractFollowup
     End Function
 
     Public Function FillSheet() As Boolean
+        Dim wb As ExcelWorkBook = Nothing
 
         Try
 
@@ -369,7 +370,7 @@ Public Class GContractFollowup
             LogInfo(ContractCustomer.Name.Value + " (" + ContractCustomer.Code.Value + ")")
 
             ' # Open/Create, Init and Fill Excel
-            Dim wb As ExcelWorkBook = OpenCustomerWorkBook(ContractCustomer)
+            wb = OpenCustomerWorkBook(ContractCustomer)
 
             ' # Update turn over columns
             Dim benchmark As Date = Date.Now
@@ -389,6 +390,8 @@ Public Class GContractFollowup
         Catch ex As Exception
 
             GGlobal.InitError(ex, Me.GetType, System.Reflection.MethodBase.GetCurrentMethod)
+            ' The customer workbook is closed unsaved.
+            If wb IsNot Nothing Then wb.Close()
             Return False
 
         End Try

@@ -110,6 +110,7 @@ Public Class GContractRecap
     ''' after saving. Errors are logged through InitError and give False.
     ''' </summary>
     Friend Function FillRecap(ByVal showExcel As Boolean, ByVal modeAuto As Boolean) As Boolean
+        Dim wrkRecap As ExcelWorkBook = Nothing
         Try
             Dim t0 = DateTime.Now
 
@@ -124,7 +125,7 @@ Public Class GContractRecap
             End If
 
             ExcelApplication.Instance.OpenApplication()
-            Dim wrkRecap = OpenRecapWorkBook()
+            wrkRecap = OpenRecapWorkBook()
 
             ' The result of FillCustomers is not checked, so the recap is saved even when no
             ' customer list was available.
@@ -139,6 +140,8 @@ Public Class GContractRecap
             Return True
         Catch ex As Exception
             GGlobal.InitError(ex, Me.GetType(), System.Reflection.MethodBase.GetCurrentMethod())
+            ' The recap is closed unsaved.
+            If wrkRecap IsNot Nothing Then wrkRecap.Close()
             Return False
         End Try
     End Function
@@ -149,8 +152,9 @@ Public Class GContractRecap
     ''' 2 by 27 range copies 54 cells.
     ''' </summary>
     Private Function FillReportFoot(ByVal recapWorkBook As ExcelWorkBook) As Boolean
+        Dim recapBkp As ExcelWorkBook = Nothing
         Try
-            Dim recapBkp As ExcelWorkBook = ExcelApplication.Instance.OpenWorkBook(PathToolkit.Instance.RecapBackupPath)
+            recapBkp = ExcelApplication.Instance.OpenWorkBook(PathToolkit.Instance.RecapBackupPath)
 
             Dim workFootDiscount As Excel.Range = recapBkp.GetWorkSheet(WorksheetsEnum.CaBrut).GetRange(RANGE_FOOTER_PERSIST_TURNOVER)
             Dim nbRowsFootDiscount As Integer = workFootDiscount.Cells.Rows.Count
@@ -185,6 +189,7 @@ Public Class GContractRecap
             Return True
         Catch ex As Exception
             GICSI.Error_Renamed.Init(MMessage, GDeclaration.EGICSDomain.EGICSDContractRecap, EContractRecap.EErrFillReportFoot, EErrorLevel.exclamation, "GContractRecap", "FillReportFoot", "", Err.Description, Err.Number, "")
+            If recapBkp IsNot Nothing Then recapBkp.Close()
             Return False
         End Try
     End Function
@@ -217,6 +222,7 @@ Public Class GContractRecap
             LogVerbose(New String("-"c, 20))
 
             RaiseEvent ChangeStatusEvent(Cc.Name.Value)
+            RaiseEvent ProgressEvent()
 
             If useReader Then
                 FillCustomer(Cc, wrkRecap, totalPeriodDiscounts)
@@ -231,14 +237,16 @@ Public Class GContractRecap
                     wshTO = wbCustomer.GetWorkSheet(1)
                 End If
 
-                FillCustomer(Cc, wrkRecap, wshTO, totalPeriodDiscounts)
-
-                ' The individual workbook is closed before the next customer is processed, so only
-                ' one follow-up workbook is open at a time.
-                If wbCustomer IsNot Nothing Then
-                    wbCustomer.Close()
-                    wbCustomer = Nothing
-                End If
+                Try
+                    FillCustomer(Cc, wrkRecap, wshTO, totalPeriodDiscounts)
+                Finally
+                    ' The individual workbook is closed before the next customer is processed, so
+                    ' only one follow-up workbook is open at a time, also when FillCustomer fails.
+                    If wbCustomer IsNot Nothing Then
+                        wbCustomer.Close()
+                        wbCustomer = Nothing
+                    End If
+                End Try
             End If
 
             LogInfo(String.Format("-- End Customer {0} ({1})", Cc.Code.Value, (DateTime.Now - t0).ToString))

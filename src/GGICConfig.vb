@@ -183,6 +183,8 @@ Class GGICConfig
     QUERY &= " FROM GenericItem"
     QUERY &= " WHERE CompanyCode" & GICSI.Company.Code.VBtoSQLEgal()
 
+    ' A second Load into the same instance starts from an empty dictionary.
+    SectorPriceGroups.Clear()
     If MDB.ExecuteQueryWithResult(QUERY, result, resultcount) Then
       While Not result.EOF
         Dim itemType As String = Trim(result.rdoColumns("ItemType").Value)
@@ -194,7 +196,7 @@ Class GGICConfig
           priceGroup.CompanyCode = Trim(result.rdoColumns("CompanyCode").Value)
           priceGroup.Type = [Enum].Parse(GetType(SectorPricegGroupTypeEnum), itemType)
           ' Key is CompanyCode-Code, for example "01-ABC". Dictionary.Add throws on a duplicate
-          ' key, including on a second Load into the same instance.
+          ' key.
           SectorPriceGroups.Add(String.Concat(priceGroup.CompanyCode, "-", priceGroup.Code), priceGroup)
         ElseIf itemType = OUT_CONTRACT_GROUP Then
           OutContractGroup = New GGroup

@@ -74,7 +74,7 @@ Public MustInherit Class GPriceCalculator
                 P.Value += LUnitP.Value / U
 
                 'DEFINES THE NEW REF. UNIT
-                LocalDate.Value = DateAdd(RefUnit, Unit.NumberOfRefUnit.Value, LocalDate.Value)
+                LocalDate.Value = DateAdd(RefUnit, 1, LocalDate.Value)
                 RemainingRefUnits -= 1S
 
             Loop While Not ((RemainingRefUnits = 0) Or (Not BOk))
@@ -199,11 +199,14 @@ Public MustInherit Class GPriceCalculator
     If (Not bOk) AndAlso Ticket.DefaultPrice.Value = True Then
 
             ' Here the period is the calendar's own PeriodType_Code, not one found from the date.
+            ' Without the calendar there is no default period, so no price.
             Calendar = dataProvider.GetCalendar(PriceGroup.Calendar_CompanyCode, PriceGroup.Calendar_Code, PriceGroup.Calendar_Type)
-            Price = dataProvider.GetPrice(PriceGroup.CompanyCode, PriceGroup.Code, Ticket.CompanyCode, Ticket.Code, Ticket.MinUnit, _
-            Calendar.CompanyCode, Calendar.Code, Calendar.CType, Calendar.PeriodType_Code, GDataGDGlobal_definst.GD.MainCurrency.CompanyCode, GDataGDGlobal_definst.GD.MainCurrency.Code)
+            If Calendar IsNot Nothing Then
+                Price = dataProvider.GetPrice(PriceGroup.CompanyCode, PriceGroup.Code, Ticket.CompanyCode, Ticket.Code, Ticket.MinUnit, _
+                Calendar.CompanyCode, Calendar.Code, Calendar.CType, Calendar.PeriodType_Code, GDataGDGlobal_definst.GD.MainCurrency.CompanyCode, GDataGDGlobal_definst.GD.MainCurrency.Code)
+            End If
 
-            bOk = Price IsNot Nothing
+            bOk = Calendar IsNot Nothing AndAlso Price IsNot Nothing
         End If
 
     'GETS THE PRICE OF THE BASE PRICEGROUP IF THERE IS ONE

@@ -42,11 +42,10 @@ Public Class GWelmeTec
     '---------------------------------------------------------------------------------------
     '
     Public Function Init(ByRef companyCode As GBasic.GBString) As Boolean
-        Dim result As Boolean
+        ' After a successful first call, later calls skip every step below and return True.
+        Dim result As Boolean = InitOK
 
         Init = True
-        ' After the first call, later calls skip every step below, so result keeps its default
-        ' and the function returns False.
         If Not InitOK Then
             result = GBasicGBGlobal_definst.GB.Init(True)
 
@@ -104,8 +103,8 @@ Public Class GWelmeTec
                 End If
                 ApplyPatchList()
             End If
-            '
-            InitOK = True
+            ' A failed initialisation is tried again on the next call.
+            InitOK = result
         End If
         '
         Init = result

@@ -42,8 +42,10 @@ Friend Class GroupTicketProxy
                     rs.MoveNext()
                 End While
             Catch ex As Exception
+                ' A set cut short by an error is not kept, and the error goes to the caller.
+                _index.Remove(priceGroupIdentifier)
+                Throw
             Finally
-                ' Exceptions are swallowed, and rows read before an error stay in the set.
                 If rs IsNot Nothing Then rs.Close()
             End Try
 

@@ -74,6 +74,7 @@ Friend Class PriceProxy
             rs.MoveNext()
 
         End While
+        rs.Close()
     End Sub
     Public Function GetPrice(ByVal priceGroup As GData.GPriceGroup, ByVal ticketIdentifier As GTicketCodeUsage, ByVal periodTypeIdentifier As PeriodTypeIdentifier, ByVal currency As GData.GCurrency) As GData.GPrice
 

@@ -155,6 +155,7 @@ Public Class Proxy
           rs.MoveNext()
         End While
       End If
+      If rs IsNot Nothing Then rs.Close()
     End If
 
     Return bRet
@@ -185,6 +186,7 @@ Public Class Proxy
         rs.MoveNext()
       End While
     End If
+    If rs IsNot Nothing Then rs.Close()
 
     Return bRet
   End Function
@@ -213,6 +215,7 @@ Public Class Proxy
         rs.MoveNext()
       End While
     End If
+    If rs IsNot Nothing Then rs.Close()
 
     Return bRet
   End Function
@@ -270,6 +273,7 @@ Public Class Proxy
     sSQL = sSQL & " ORDER BY Name ASC"
 
     If Not GDataGDGlobal_definst.GD.ExecuteQueryWithResult(sSQL, rs, iNbr) Then
+      If rs IsNot Nothing Then rs.Close()
       Return Nothing
     End If
 
@@ -283,6 +287,7 @@ Public Class Proxy
       arrCustomer.Add(cust)
       rs.MoveNext()
     End While
+    rs.Close()
 
     Return arrCustomer
   End Function

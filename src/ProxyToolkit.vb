@@ -258,8 +258,9 @@ Friend Class PeriodTypeProxy
                 ' A default period type that has no period in this calendar is read directly.
                 If extendedCalendard.DefaultPeriodType Is Nothing AndAlso Not String.IsNullOrEmpty(calendar.PeriodType_Code.Value) Then
                     Dim periodType As New GPeriodType
-                    GD.FindPeriodType(calendar.CompanyCode, calendar.Code, calendar.CType, calendar.PeriodType_Code, periodType)
-                    extendedCalendard.DefaultPeriodType = periodType
+                    If GD.FindPeriodType(calendar.CompanyCode, calendar.Code, calendar.CType, calendar.PeriodType_Code, periodType) Then
+                        extendedCalendard.DefaultPeriodType = periodType
+                    End If
                 End If
             Catch ex As Exception
                 ' Periods already read stay in the cache.

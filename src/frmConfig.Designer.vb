@@ -252,9 +252,9 @@ Partial Class frmConfig
 		Me.TableLayoutPanel17.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
 		Me.TableLayoutPanel17.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
 		Me.TableLayoutPanel17.ColumnStyles.Add(New System.Windows.Forms.ColumnStyle(System.Windows.Forms.SizeType.Percent, 33.33333!))
-		Me.TableLayoutPanel17.Controls.Add(Me.pgNetGroupSelector, 0, 1)
+		Me.TableLayoutPanel17.Controls.Add(Me.pgNetGroupSelector, 1, 1)
 		Me.TableLayoutPanel17.Controls.Add(Me.pgRemIndivSelector, 0, 0)
-		Me.TableLayoutPanel17.Controls.Add(Me.pgOutContractSelector, 1, 1)
+		Me.TableLayoutPanel17.Controls.Add(Me.pgOutContractSelector, 2, 1)
 		Me.TableLayoutPanel17.Controls.Add(Me.pgNetIndivSelector, 0, 1)
 		Me.TableLayoutPanel17.Controls.Add(Me.pgRemGroupSelector, 1, 0)
 		Me.TableLayoutPanel17.Dock = System.Windows.Forms.DockStyle.Fill

@@ -256,8 +256,7 @@ Partial Public Class frmSectorList
       '
       If Not IsConfigValid() Then
         ' Echoue si la configuration n'est pas valide
-        GUI.GErrorMessage.Display(UpgradeSupport.GBasicGBGlobal_definst.GB.Error)
-        ' The error is shown here before returning False.
+        ' The caller shows the error.
         Return False
       Else
         Dim I As Integer

@@ -13,7 +13,7 @@ Public Class PriceCalculatorTests
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
-        TestHost.Execute("Suite.db", "DELETE FROM Price WHERE ExternalRef='test'; UPDATE PriceGroup SET Exclusive=0; UPDATE Ticket SET MinUnit=1 WHERE Code='TRV6'")
+        TestHost.Execute("Suite.db", "DELETE FROM Price WHERE ExternalRef='test'; UPDATE PriceGroup SET Exclusive=0, Calendar_Code='CAL'; UPDATE Ticket SET MinUnit=1 WHERE Code='TRV6'")
         _component.DisconnectDB()
     End Sub
 
@@ -43,6 +43,8 @@ Public Class PriceCalculatorTests
     <Fact>
     Public Sub ADefaultPriceTicketTakesTheCalendarDefaultPeriod()
         Assert.Equal(900.0, Price("DEF", "SAIS", 1, #12/01/2026#).Value)
+        TestHost.Execute("Suite.db", "UPDATE PriceGroup SET Calendar_Code='NONE' WHERE Code='DEF'")
+        Assert.Null(Price("DEF", "SAIS", 1, #12/01/2026#))
     End Sub
 
     <Fact>
@@ -75,7 +77,7 @@ Public Class PriceCalculatorTests
     Public Sub AProrataPriceSharesTheUnitsBetweenPeriods()
         AddPrice("PUB", "PRO4", "A49", 40)
         AddPrice("PUB", "PRO4", "A50", 80)
-        Assert.Equal(60.0, Price("PUB", "PRO4", 1, #12/06/2026 4:00:00 PM#, True).Value)
+        Assert.Equal(60.0, Price("PUB", "PRO4", 1, #12/06/2026 10:00:00 PM#, True).Value)
     End Sub
 
 End Class

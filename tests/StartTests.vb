@@ -21,6 +21,11 @@ Public Class StartTests
         Assert.True(config.CCTypeList.ExistItem("C1-TO"))
         Dim patches As GMDBResultSet = Nothing
         Assert.True(GGlobal.MDB.ExecuteQueryWithResultNoNbr("SELECT CompanyCode FROM Patch", patches))
+
+        ' A second Init, and a second Load of the configuration, succeed.
+        Assert.True(component.Init(New GBString("C1")))
+        Assert.True(config.Load(New GBString("C1")))
+        Assert.Equal(5, config.SectorPriceGroups.Count)
         component.DisconnectDB()
     End Sub
 
@@ -38,6 +43,9 @@ Public Class StartTests
         Finally
             File.WriteAllText(ini, original)
         End Try
+        ' A failed Init is tried again.
+        Assert.True(component.Init(New GBString("C1")))
+        component.DisconnectDB()
     End Sub
 
     <Fact>
