@@ -571,11 +571,11 @@ Public Class GContractFollowup
         Else
             If GGlobal.LORVOTROConfig.SectorPriceGroups.ContainsKey(pgCompanyCodeWithCode) Then
                 Select Case GGlobal.LORVOTROConfig.SectorPriceGroups(pgCompanyCodeWithCode).Type
-                    Case SectorPricegGroupTypeEnum.PgNetGroup : Return SectorColumnEnum.NetGroup
-                    Case SectorPricegGroupTypeEnum.PgNetIndiv : Return SectorColumnEnum.NetIndiv
-                    Case SectorPricegGroupTypeEnum.PgRemisableGroup : Return SectorColumnEnum.RemisableGroup
-                    Case SectorPricegGroupTypeEnum.PgRemisableIndiv : Return SectorColumnEnum.RemisableIndiv
-                    Case SectorPricegGroupTypeEnum.PgOutContract : Return SectorColumnEnum.NonContractuel
+                    Case SectorPriceGroupTypeEnum.PgNetGroup : Return SectorColumnEnum.NetGroup
+                    Case SectorPriceGroupTypeEnum.PgNetIndiv : Return SectorColumnEnum.NetIndiv
+                    Case SectorPriceGroupTypeEnum.PgRemisableGroup : Return SectorColumnEnum.RemisableGroup
+                    Case SectorPriceGroupTypeEnum.PgRemisableIndiv : Return SectorColumnEnum.RemisableIndiv
+                    Case SectorPriceGroupTypeEnum.PgOutContract : Return SectorColumnEnum.NonContractuel
                     Case Else : Return SectorColumnEnum.NonRemisable
                 End Select
             Else

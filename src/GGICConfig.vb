@@ -190,11 +190,11 @@ Class GGICConfig
         Dim itemType As String = Trim(result.rdoColumns("ItemType").Value)
         ' IsDefined with a string matches enum names exactly. Other item types fall through to the
         ' two constants, and unmatched ones are ignored.
-        If [Enum].IsDefined(GetType(SectorPricegGroupTypeEnum), itemType) Then
+        If [Enum].IsDefined(GetType(SectorPriceGroupTypeEnum), itemType) Then
           Dim priceGroup As New SectorPriceGroup()
           priceGroup.Code = Trim(result.rdoColumns("Code").Value)
           priceGroup.CompanyCode = Trim(result.rdoColumns("CompanyCode").Value)
-          priceGroup.Type = [Enum].Parse(GetType(SectorPricegGroupTypeEnum), itemType)
+          priceGroup.Type = [Enum].Parse(GetType(SectorPriceGroupTypeEnum), itemType)
           ' Key is CompanyCode-Code, for example "01-ABC". Dictionary.Add throws on a duplicate
           ' key.
           SectorPriceGroups.Add(String.Concat(priceGroup.CompanyCode, "-", priceGroup.Code), priceGroup)

@@ -84,7 +84,7 @@ Public Class CalendarProxy
     ''' name.
     ''' </summary>
     Private Function FormatId(companyCode As GBString, code As GBString, calendarType As GData.GDeclaration.ECalendarType) As String
-        Return New CalendardIdentifier(companyCode.Value, code.Value, calendarType).ToString
+        Return New CalendarIdentifier(companyCode.Value, code.Value, calendarType).ToString
     End Function
 End Class
 
@@ -92,26 +92,26 @@ End Class
 ''' Both constructors produce the same text for the same calendar, so a key built from codes
 ''' matches a key built from a GCalendar.
 ''' </summary>
-Friend Class CalendardIdentifier
+Friend Class CalendarIdentifier
 
     Public Code As String
     Public CompanyCode As String
-    Public CalendardType As GData.GDeclaration.ECalendarType
+    Public CalendarType As GData.GDeclaration.ECalendarType
 
-    Public Sub New(companyCode As String, code As String, calendardType As GData.GDeclaration.ECalendarType)
+    Public Sub New(companyCode As String, code As String, calendarType As GData.GDeclaration.ECalendarType)
         Me.CompanyCode = companyCode
         Me.Code = code
-        Me.CalendardType = calendardType
+        Me.CalendarType = calendarType
     End Sub
 
     Public Sub New(calendar As GCalendar)
         Me.CompanyCode = calendar.CompanyCode.Value
         Me.Code = calendar.Code.Value
-        Me.CalendardType = calendar.CType
+        Me.CalendarType = calendar.CType
     End Sub
 
     Public Overrides Function ToString() As String
-        Return String.Format("{0}-{1}-{2}", CompanyCode, Code, CalendardType)
+        Return String.Format("{0}-{1}-{2}", CompanyCode, Code, CalendarType)
     End Function
 
 End Class
@@ -123,25 +123,25 @@ End Class
 Friend Class PeriodTypeIdentifier
     Public CompanyCode As String
     Public Code As String
-    Public CalendardCode As String
-    Public CalendardType As GData.GDeclaration.ECalendarType
+    Public CalendarCode As String
+    Public CalendarType As GData.GDeclaration.ECalendarType
 
-    Public Sub New(companyCode As String, code As String, calendardCode As String, calendardType As GData.GDeclaration.ECalendarType)
+    Public Sub New(companyCode As String, code As String, calendarCode As String, calendarType As GData.GDeclaration.ECalendarType)
         Me.Code = code
         Me.CompanyCode = companyCode
-        Me.CalendardType = calendardType
-        Me.CalendardCode = calendardCode
+        Me.CalendarType = calendarType
+        Me.CalendarCode = calendarCode
     End Sub
 
     Public Sub New(periodType As GPeriodType)
         Me.Code = periodType.Code.Value
         Me.CompanyCode = periodType.CompanyCode.Value
-        Me.CalendardType = periodType.Calendar_Type
-        Me.CalendardCode = periodType.Calendar_Code.Value
+        Me.CalendarType = periodType.Calendar_Type
+        Me.CalendarCode = periodType.Calendar_Code.Value
     End Sub
 
     Public Overrides Function ToString() As String
-        Return String.Format("{0}-{1}-{2}-{3}", CompanyCode, Code, CalendardCode, CalendardType)
+        Return String.Format("{0}-{1}-{2}-{3}", CompanyCode, Code, CalendarCode, CalendarType)
     End Function
 
 End Class
@@ -154,14 +154,14 @@ Friend Class PeriodTypeProxy
     ''' One cache entry per calendar: its periods sorted by start and then end date, and its
     ''' default period type.
     ''' </summary>
-    Private Class ExtendedCalendard
+    Private Class ExtendedCalendar
 
-        Public Calendard As GCalendar
+        Public Calendar As GCalendar
         Public DefaultPeriodType As GPeriodType
         Public Periods As New List(Of ExtendedPeriod)
 
         Public Overrides Function ToString() As String
-            Return New GCodeAndCompany(Calendard.Code.Value, Calendard.CompanyCode.Value).ToString
+            Return New GCodeAndCompany(Calendar.Code.Value, Calendar.CompanyCode.Value).ToString
         End Function
     End Class
 
@@ -182,7 +182,7 @@ Friend Class PeriodTypeProxy
     ''' <summary>
     ''' Sorted list of price by periods per calendar
     ''' </summary>
-    Private ReadOnly _index As New Dictionary(Of String, ExtendedCalendard)
+    Private ReadOnly _index As New Dictionary(Of String, ExtendedCalendar)
 
     ''' <summary>
     ''' A Nothing calendar is ignored here. GetDefaultPeriodType and GetPeriodType fail earlier,
@@ -192,14 +192,14 @@ Friend Class PeriodTypeProxy
 
         If calendar Is Nothing Then
         Else
-            Dim sort = New CalendardIdentifier(calendar).ToString
+            Dim id = New CalendarIdentifier(calendar).ToString
             Dim periodTypes = New Dictionary(Of String, GPeriodType)
-            Dim extendedCalendard As New ExtendedCalendard
-            extendedCalendard.Calendard = calendar
+            Dim extendedCalendar As New ExtendedCalendar
+            extendedCalendar.Calendar = calendar
             ' The entry is stored before the query runs. If the query fails or throws, the
             ' calendar stays cached with whatever periods were read, and it is never reloaded.
             ' The getters then find the key instead of throwing.
-            _index(sort) = extendedCalendard
+            _index(id) = extendedCalendar
 
             Dim sql As String
             Dim req As GBasic.GMDBResultSet = Nothing
@@ -242,11 +242,11 @@ Friend Class PeriodTypeProxy
                         extendedPeriod.StartDate = GBasic.GBDate.ConvertDateFromSQL(req.rdoColumns("StartDate").Value)
                         extendedPeriod.EndDate = GBasic.GBDate.ConvertDateFromSQL(req.rdoColumns("EndDate").Value)
 
-                        extendedCalendard.Periods.Add(extendedPeriod)
+                        extendedCalendar.Periods.Add(extendedPeriod)
                         ' The default is taken from the first row, in date order, whose code
                         ' equals the calendar's default period type code.
-                        If extendedCalendard.DefaultPeriodType Is Nothing AndAlso calendar.PeriodType_Code.Value = periodType.Code.Value Then
-                            extendedCalendard.DefaultPeriodType = periodType
+                        If extendedCalendar.DefaultPeriodType Is Nothing AndAlso calendar.PeriodType_Code.Value = periodType.Code.Value Then
+                            extendedCalendar.DefaultPeriodType = periodType
                         End If
 
                         req.MoveNext()
@@ -256,10 +256,10 @@ Friend Class PeriodTypeProxy
                 End If
 
                 ' A default period type that has no period in this calendar is read directly.
-                If extendedCalendard.DefaultPeriodType Is Nothing AndAlso Not String.IsNullOrEmpty(calendar.PeriodType_Code.Value) Then
+                If extendedCalendar.DefaultPeriodType Is Nothing AndAlso Not String.IsNullOrEmpty(calendar.PeriodType_Code.Value) Then
                     Dim periodType As New GPeriodType
                     If GD.FindPeriodType(calendar.CompanyCode, calendar.Code, calendar.CType, calendar.PeriodType_Code, periodType) Then
-                        extendedCalendard.DefaultPeriodType = periodType
+                        extendedCalendar.DefaultPeriodType = periodType
                     End If
                 End If
             Catch ex As Exception
@@ -275,12 +275,12 @@ Friend Class PeriodTypeProxy
     End Sub
 
     Public Function GetDefaultPeriodType(calendar As GCalendar) As GPeriodType
-        Dim sort = New CalendardIdentifier(calendar).ToString
-        If _index.ContainsKey(sort) = False Then
+        Dim id = New CalendarIdentifier(calendar).ToString
+        If _index.ContainsKey(id) = False Then
             Initialize(calendar)
         End If
 
-        Return _index(sort).DefaultPeriodType
+        Return _index(id).DefaultPeriodType
     End Function
 
     ''' <summary>
@@ -289,13 +289,13 @@ Friend Class PeriodTypeProxy
     ''' the earliest start wins.
     ''' </summary>
     Public Function GetPeriodType(calendar As GCalendar, dateValidity As GBDate) As GPeriodType
-        Dim sort = New CalendardIdentifier(calendar).ToString
-        If _index.ContainsKey(sort) = False Then
+        Dim id = New CalendarIdentifier(calendar).ToString
+        If _index.ContainsKey(id) = False Then
             Initialize(calendar)
         End If
 
-        Dim extendedCalendard = _index(sort)
-        For Each period In extendedCalendard.Periods
+        Dim extendedCalendar = _index(id)
+        For Each period In extendedCalendar.Periods
             ' The list is sorted by start date, so no later period can contain the date.
             If period.StartDate > dateValidity.Value Then
                 Return Nothing

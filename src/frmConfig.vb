@@ -48,15 +48,15 @@ Friend Class frmConfig
             ' no entry go to no selector and stay available.
             If GGlobal.LORVOTROConfig.SectorPriceGroups.ContainsKey(key) Then
                 Select Case GGlobal.LORVOTROConfig.SectorPriceGroups(key).Type
-                    Case SectorPricegGroupTypeEnum.PgOutContract
+                    Case SectorPriceGroupTypeEnum.PgOutContract
                         pgOutContractSelector.Items.Add(selectedItem)
-                    Case SectorPricegGroupTypeEnum.PgRemisableIndiv
+                    Case SectorPriceGroupTypeEnum.PgRemisableIndiv
                         pgRemIndivSelector.Items.Add(selectedItem)
-                    Case SectorPricegGroupTypeEnum.PgRemisableGroup
+                    Case SectorPriceGroupTypeEnum.PgRemisableGroup
                         pgRemGroupSelector.Items.Add(selectedItem)
-                    Case SectorPricegGroupTypeEnum.PgNetIndiv
+                    Case SectorPriceGroupTypeEnum.PgNetIndiv
                         pgNetIndivSelector.Items.Add(selectedItem)
-                    Case SectorPricegGroupTypeEnum.PgNetGroup
+                    Case SectorPriceGroupTypeEnum.PgNetGroup
                         pgNetGroupSelector.Items.Add(selectedItem)
                 End Select
             End If
@@ -203,11 +203,11 @@ Friend Class frmConfig
             ' The category map is rebuilt entirely from the five selectors. Anything not shown in
             ' a selector is dropped on save.
             .SectorPriceGroups.Clear()
-            AddSectorPriceGroups(pgRemIndivSelector.Items, SectorPricegGroupTypeEnum.PgRemisableIndiv)
-            AddSectorPriceGroups(pgOutContractSelector.Items, SectorPricegGroupTypeEnum.PgOutContract)
-            AddSectorPriceGroups(pgNetGroupSelector.Items, SectorPricegGroupTypeEnum.PgNetGroup)
-            AddSectorPriceGroups(pgNetIndivSelector.Items, SectorPricegGroupTypeEnum.PgNetIndiv)
-            AddSectorPriceGroups(pgRemGroupSelector.Items, SectorPricegGroupTypeEnum.PgRemisableGroup)
+            AddSectorPriceGroups(pgRemIndivSelector.Items, SectorPriceGroupTypeEnum.PgRemisableIndiv)
+            AddSectorPriceGroups(pgOutContractSelector.Items, SectorPriceGroupTypeEnum.PgOutContract)
+            AddSectorPriceGroups(pgNetGroupSelector.Items, SectorPriceGroupTypeEnum.PgNetGroup)
+            AddSectorPriceGroups(pgNetIndivSelector.Items, SectorPriceGroupTypeEnum.PgNetIndiv)
+            AddSectorPriceGroups(pgRemGroupSelector.Items, SectorPriceGroupTypeEnum.PgRemisableGroup)
 
             ' Rebuilt from the right-hand list. The key CompanyCode-Code must match the
             ' Suffix-Code lookup in loadB2BTypeList, or saved types will load as unselected.
@@ -234,7 +234,7 @@ Friend Class frmConfig
 	End Sub
 
 
-    Private Sub AddSectorPriceGroups(ByVal items As List(Of GBasic.GItem), ByVal type As SectorPricegGroupTypeEnum)
+    Private Sub AddSectorPriceGroups(ByVal items As List(Of GBasic.GItem), ByVal type As SectorPriceGroupTypeEnum)
         For Each item As GBasic.GItem In items
             GGlobal.LORVOTROConfig.SectorPriceGroups.Add(item.Suffix + "-" + item.Code, New SectorPriceGroup(item, type))
         Next

@@ -49,7 +49,7 @@ Public Class ConfigTests
         Assert.Equal("TVA20", saved.Tax.Code.Value)
         Assert.Equal("DEF", saved.PublicPriceGroup.Code.Value)
         Assert.Equal({"VAL", "STA"}, {saved.Sector1.Code.Value, saved.Sector2.Code.Value})
-        Assert.Equal(SectorPricegGroupTypeEnum.PgNetGroup, saved.SectorPriceGroups("C1-BAS").Type)
+        Assert.Equal(SectorPriceGroupTypeEnum.PgNetGroup, saved.SectorPriceGroups("C1-BAS").Type)
         Assert.Equal(6, saved.SectorPriceGroups.Count)
         Assert.True(saved.CCTypeList.ExistItem("C1-AG"))
         Assert.Equal("HC", saved.OutContractGroup.Code.Value)

@@ -15,7 +15,7 @@ Public Class StartTests
         Assert.Equal("TVA10", config.Tax.Code.Value)
         Assert.Equal("CAL", config.PublicPriceGroup.Calendar_Code.Value)
         Assert.Equal("HC", config.OutContractGroup.Code.Value)
-        Assert.Equal(SectorPricegGroupTypeEnum.PgRemisableGroup, config.SectorPriceGroups("C1-RG").Type)
+        Assert.Equal(SectorPriceGroupTypeEnum.PgRemisableGroup, config.SectorPriceGroups("C1-RG").Type)
         Assert.Equal(5, config.SectorPriceGroups.Count)
         Assert.Equal(2, config.CCTypeList.Count)
         Assert.True(config.CCTypeList.ExistItem("C1-TO"))
