@@ -156,32 +156,32 @@ Public Class GContractRecap
         Try
             recapBkp = ExcelApplication.Instance.OpenWorkBook(PathToolkit.Instance.RecapBackupPath)
 
-            Dim workFootDiscount As Excel.Range = recapBkp.GetWorkSheet(WorksheetsEnum.CaBrut).GetRange(RANGE_FOOTER_PERSIST_TURNOVER)
-            Dim nbRowsFootDiscount As Integer = workFootDiscount.Cells.Rows.Count
-            Dim nbColsFootDiscount As Integer = workFootDiscount.Cells.Columns.Count
-            For i As Integer = 1 To nbRowsFootDiscount
-                For j As Integer = 1 To nbColsFootDiscount
+            Dim backupPersistTurnover As Excel.Range = recapBkp.GetWorkSheet(WorksheetsEnum.CaBrut).GetRange(RANGE_FOOTER_PERSIST_TURNOVER)
+            Dim nbRowsPersistTurnover As Integer = backupPersistTurnover.Cells.Rows.Count
+            Dim nbColsPersistTurnover As Integer = backupPersistTurnover.Cells.Columns.Count
+            For i As Integer = 1 To nbRowsPersistTurnover
+                For j As Integer = 1 To nbColsPersistTurnover
                     ' Assignment goes through the Range default property, so values are carried
                     ' over but not formats.
-                    recapWorkBook.GetWorkSheet(WorksheetsEnum.CaBrut).GetRange(RANGE_FOOTER_PERSIST_TURNOVER).Cells(i, j) = workFootDiscount.Cells(i, j)
+                    recapWorkBook.GetWorkSheet(WorksheetsEnum.CaBrut).GetRange(RANGE_FOOTER_PERSIST_TURNOVER).Cells(i, j) = backupPersistTurnover.Cells(i, j)
                 Next
             Next
 
-            workFootDiscount = recapBkp.GetWorkSheet(WorksheetsEnum.CaContractuel).GetRange(RANGE_FOOTER_PERSIST_TURNOVER_CONTRACTUAL)
-            nbRowsFootDiscount = workFootDiscount.Cells.Rows.Count
-            nbColsFootDiscount = workFootDiscount.Cells.Columns.Count
-            For i As Integer = 1 To nbRowsFootDiscount
-                For j As Integer = 1 To nbColsFootDiscount
-                    recapWorkBook.GetWorkSheet(WorksheetsEnum.CaContractuel).GetRange(RANGE_FOOTER_PERSIST_TURNOVER_CONTRACTUAL).Cells(i, j) = workFootDiscount.Cells(i, j)
+            backupPersistTurnover = recapBkp.GetWorkSheet(WorksheetsEnum.CaContractuel).GetRange(RANGE_FOOTER_PERSIST_TURNOVER_CONTRACTUAL)
+            nbRowsPersistTurnover = backupPersistTurnover.Cells.Rows.Count
+            nbColsPersistTurnover = backupPersistTurnover.Cells.Columns.Count
+            For i As Integer = 1 To nbRowsPersistTurnover
+                For j As Integer = 1 To nbColsPersistTurnover
+                    recapWorkBook.GetWorkSheet(WorksheetsEnum.CaContractuel).GetRange(RANGE_FOOTER_PERSIST_TURNOVER_CONTRACTUAL).Cells(i, j) = backupPersistTurnover.Cells(i, j)
                 Next
             Next
 
-            workFootDiscount = recapBkp.GetWorkSheet(WorksheetsEnum.CaRemisable).GetRange(RANGE_FOOTER_PERSIST_TURNOVER_REMISABLE)
-            nbRowsFootDiscount = workFootDiscount.Cells.Rows.Count
-            nbColsFootDiscount = workFootDiscount.Cells.Columns.Count
-            For i As Integer = 1 To nbRowsFootDiscount
-                For j As Integer = 1 To nbColsFootDiscount
-                    recapWorkBook.GetWorkSheet(WorksheetsEnum.CaRemisable).GetRange(RANGE_FOOTER_PERSIST_TURNOVER_REMISABLE).Cells(i, j) = workFootDiscount.Cells(i, j)
+            backupPersistTurnover = recapBkp.GetWorkSheet(WorksheetsEnum.CaRemisable).GetRange(RANGE_FOOTER_PERSIST_TURNOVER_REMISABLE)
+            nbRowsPersistTurnover = backupPersistTurnover.Cells.Rows.Count
+            nbColsPersistTurnover = backupPersistTurnover.Cells.Columns.Count
+            For i As Integer = 1 To nbRowsPersistTurnover
+                For j As Integer = 1 To nbColsPersistTurnover
+                    recapWorkBook.GetWorkSheet(WorksheetsEnum.CaRemisable).GetRange(RANGE_FOOTER_PERSIST_TURNOVER_REMISABLE).Cells(i, j) = backupPersistTurnover.Cells(i, j)
                 Next
             Next
 
@@ -252,16 +252,16 @@ Public Class GContractRecap
             LogInfo(String.Format("-- End Customer {0} ({1})", Cc.Code.Value, (DateTime.Now - t0).ToString))
         Next
 
-        Dim recapDetailSheet As ExcelWorkSheet = wrkRecap.GetWorkSheet(WorksheetsEnum.CaBrut)
-        recapDetailSheet.FindRow(RANGE_FOOTER_DISCOUNT)
+        Dim recapAmountSheet As ExcelWorkSheet = wrkRecap.GetWorkSheet(WorksheetsEnum.CaBrut)
+        recapAmountSheet.FindRow(RANGE_FOOTER_DISCOUNT)
 
-        Dim wrkFootDiscount = recapDetailSheet.GetRange(RANGE_FOOTER_DISCOUNT)
+        Dim wrkFootDiscount = recapAmountSheet.GetRange(RANGE_FOOTER_DISCOUNT)
 
         ' This runs only after all customers, when the totals are complete. A period with no
         ' follow-up data, or a header that is not a period, gets 0 rather than a leftover model
         ' value.
         For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
-            Dim tmpHeaderPeriod As String = recapDetailSheet.GetRange(RANGE_HEADER_AMOUNT).Cells(i).Value
+            Dim tmpHeaderPeriod As String = recapAmountSheet.GetRange(RANGE_HEADER_AMOUNT).Cells(i).Value
             If totalPeriodDiscounts.ContainsKey(tmpHeaderPeriod) Then
                 wrkFootDiscount.Cells(i) = totalPeriodDiscounts.Item(tmpHeaderPeriod)
             Else
@@ -271,15 +271,15 @@ Public Class GContractRecap
 
         wrkFootDiscount = Nothing
 
-        recapDetailSheet = wrkRecap.GetWorkSheet(WorksheetsEnum.CaContractuel)
-        recapDetailSheet.FindRow(RANGE_FOOTER_DISCOUNT_CONTRACTUAL)
+        recapAmountSheet = wrkRecap.GetWorkSheet(WorksheetsEnum.CaContractuel)
+        recapAmountSheet.FindRow(RANGE_FOOTER_DISCOUNT_CONTRACTUAL)
 
         ' The contractual footer is looked up by this sheet's own header text. A period is
         ' therefore matched even if its column differs from the gross sheet.
-        Dim wrkFootDiscountContract = recapDetailSheet.GetRange(RANGE_FOOTER_DISCOUNT_CONTRACTUAL)
+        Dim wrkFootDiscountContract = recapAmountSheet.GetRange(RANGE_FOOTER_DISCOUNT_CONTRACTUAL)
 
         For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
-            Dim tmpHeaderPeriod As String = recapDetailSheet.GetRange(RANGE_HEADER_AMOUNT_CONTRACTUAL).Cells(i).Value
+            Dim tmpHeaderPeriod As String = recapAmountSheet.GetRange(RANGE_HEADER_AMOUNT_CONTRACTUAL).Cells(i).Value
             If totalPeriodDiscounts.ContainsKey(tmpHeaderPeriod) Then
                 wrkFootDiscountContract.Cells(i) = totalPeriodDiscounts.Item(tmpHeaderPeriod)
             Else
@@ -289,21 +289,21 @@ Public Class GContractRecap
 
         wrkFootDiscountContract = Nothing
 
-        recapDetailSheet = wrkRecap.GetWorkSheet(WorksheetsEnum.CaRemisable)
-        recapDetailSheet.FindRow(RANGE_FOOTER_DISCOUNT_REMISABLE)
+        recapAmountSheet = wrkRecap.GetWorkSheet(WorksheetsEnum.CaRemisable)
+        recapAmountSheet.FindRow(RANGE_FOOTER_DISCOUNT_REMISABLE)
 
-        Dim wrkFootDiscountTurnover = recapDetailSheet.GetRange(RANGE_FOOTER_DISCOUNT_REMISABLE)
+        Dim wrkFootDiscountRemisable = recapAmountSheet.GetRange(RANGE_FOOTER_DISCOUNT_REMISABLE)
 
         For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
-            Dim tmpHeaderPeriod As String = recapDetailSheet.GetRange(RANGE_HEADER_AMOUNT_REMISABLE).Cells(i).Value
+            Dim tmpHeaderPeriod As String = recapAmountSheet.GetRange(RANGE_HEADER_AMOUNT_REMISABLE).Cells(i).Value
             If totalPeriodDiscounts.ContainsKey(tmpHeaderPeriod) Then
-                wrkFootDiscountTurnover.Cells(i) = totalPeriodDiscounts.Item(tmpHeaderPeriod)
+                wrkFootDiscountRemisable.Cells(i) = totalPeriodDiscounts.Item(tmpHeaderPeriod)
             Else
-                wrkFootDiscountTurnover.Cells(i) = 0
+                wrkFootDiscountRemisable.Cells(i) = 0
             End If
         Next
 
-        wrkFootDiscountTurnover = Nothing
+        wrkFootDiscountRemisable = Nothing
 
         'Suppression lignes vides
         wrkRecap.GetWorkSheet(WorksheetsEnum.QuantiteBrut).GetRange(RANGE_LAST_QUANTITY).EntireRow.Delete()
@@ -377,9 +377,8 @@ Public Class GContractRecap
                 ' case-sensitively, are filled. Other columns keep whatever the template row
                 ' holds.
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
-                    Dim countSubset = reader.Read(CodePeriod, GContractFollowup.ColumnEnum.QuantiteTotalBrut)
-                    recapSheetRange.Cells(i) = countSubset
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    recapSheetRange.Cells(i) = reader.Read(CodePeriod, GContractFollowup.ColumnEnum.QuantiteTotalBrut)
                 End If
             Next
         End If
@@ -399,7 +398,7 @@ Public Class GContractRecap
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_QUANTITY_CONTRACTUAL).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
                     Dim countSubset As Double = 0
                     ' The contractual figure is the sum of discountable individual, discountable
                     ' group and non-discountable. For example, 10 + 5 + 3 gives 18, where the
@@ -418,26 +417,26 @@ Public Class GContractRecap
         recapSheet.GetRange(RANGE_LAST_QUANTITY_REMISABLE).Copy()
         recapSheet.GetRange(RANGE_LAST_QUANTITY_REMISABLE).Insert(Excel.XlDirection.xlDown)
 
-        Dim recapSheetRangeTurnover = recapSheet.GetRange(RANGE_LAST_QUANTITY_REMISABLE).Offset(-1, 0)
-        recapSheetRangeTurnover.Cells(1).value = Cc.Name.Value
-        recapSheetRangeTurnover.Cells(2).value = Cc.Code.Value
-        recapSheetRangeTurnover.Cells(3).value = Cc.Nationality.Value
-        recapSheetRangeTurnover.Cells(4).value = Cc.CustomerType.Value
+        Dim recapSheetRangeRemisable = recapSheet.GetRange(RANGE_LAST_QUANTITY_REMISABLE).Offset(-1, 0)
+        recapSheetRangeRemisable.Cells(1).value = Cc.Name.Value
+        recapSheetRangeRemisable.Cells(2).value = Cc.Code.Value
+        recapSheetRangeRemisable.Cells(3).value = Cc.Nationality.Value
+        recapSheetRangeRemisable.Cells(4).value = Cc.CustomerType.Value
         If existFollowup Then
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_QUANTITY_REMISABLE).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
                     Dim countSubset As Double = 0
                     ' The discountable figure excludes the non-discountable part. The difference
                     ' from the contractual sheet is what the contract covers without discount.
                     countSubset += reader.Read(CodePeriod, GContractFollowup.ColumnEnum.QuantiteTotalRemisableIndiv)
                     countSubset += reader.Read(CodePeriod, GContractFollowup.ColumnEnum.QuantiteTotalRemisableGroup)
-                    recapSheetRangeTurnover.Cells(i) = countSubset
+                    recapSheetRangeRemisable.Cells(i) = countSubset
                 End If
             Next
         End If
-        recapSheetRangeTurnover = Nothing
+        recapSheetRangeRemisable = Nothing
 
         'JourneeBrut
         recapSheet = wrkRecap.GetWorkSheet(WorksheetsEnum.JourneeBrut)
@@ -453,9 +452,8 @@ Public Class GContractRecap
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_DAY).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
-                    Dim countSubset = reader.Read(CodePeriod, GContractFollowup.ColumnEnum.JourneeTotalBrut)
-                    recapSheetRange.Cells(i) = countSubset
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    recapSheetRange.Cells(i) = reader.Read(CodePeriod, GContractFollowup.ColumnEnum.JourneeTotalBrut)
                 End If
             Next
         End If
@@ -475,7 +473,7 @@ Public Class GContractRecap
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_DAY_CONTRACTUAL).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
                     Dim countSubset As Double = 0
                     countSubset += reader.Read(CodePeriod, GContractFollowup.ColumnEnum.JourneeTotalRemisableIndiv)
                     countSubset += reader.Read(CodePeriod, GContractFollowup.ColumnEnum.JourneeTotalRemisableGroup)
@@ -491,24 +489,24 @@ Public Class GContractRecap
         recapSheet.GetRange(RANGE_LAST_DAY_REMISABLE).Copy()
         recapSheet.GetRange(RANGE_LAST_DAY_REMISABLE).Insert(Excel.XlDirection.xlDown)
 
-        Dim recapSheetRangeTurnoverDay = recapSheet.GetRange(RANGE_LAST_DAY_REMISABLE).Offset(-1, 0)
-        recapSheetRangeTurnoverDay.Cells(1).value = Cc.Name.Value
-        recapSheetRangeTurnoverDay.Cells(2).value = Cc.Code.Value
-        recapSheetRangeTurnoverDay.Cells(3).value = Cc.Nationality.Value
-        recapSheetRangeTurnoverDay.Cells(4).value = Cc.CustomerType.Value
+        Dim recapSheetRangeRemisableDay = recapSheet.GetRange(RANGE_LAST_DAY_REMISABLE).Offset(-1, 0)
+        recapSheetRangeRemisableDay.Cells(1).value = Cc.Name.Value
+        recapSheetRangeRemisableDay.Cells(2).value = Cc.Code.Value
+        recapSheetRangeRemisableDay.Cells(3).value = Cc.Nationality.Value
+        recapSheetRangeRemisableDay.Cells(4).value = Cc.CustomerType.Value
         If existFollowup Then
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_DAY_REMISABLE).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
                     Dim countSubset As Double = 0
                     countSubset += reader.Read(CodePeriod, GContractFollowup.ColumnEnum.JourneeTotalRemisableIndiv)
                     countSubset += reader.Read(CodePeriod, GContractFollowup.ColumnEnum.JourneeTotalRemisableGroup)
-                    recapSheetRangeTurnoverDay.Cells(i) = countSubset
+                    recapSheetRangeRemisableDay.Cells(i) = countSubset
                 End If
             Next
         End If
-        recapSheetRangeTurnoverDay = Nothing
+        recapSheetRangeRemisableDay = Nothing
 
         'MontantBrut
         recapSheet = wrkRecap.GetWorkSheet(WorksheetsEnum.CaBrut)
@@ -524,9 +522,8 @@ Public Class GContractRecap
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_AMOUNT).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
-                    Dim countSubset = reader.Read(CodePeriod, GContractFollowup.ColumnEnum.MontantTotalBrut)
-                    recapSheetRangeAmount.Cells(i) = countSubset
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    recapSheetRangeAmount.Cells(i) = reader.Read(CodePeriod, GContractFollowup.ColumnEnum.MontantTotalBrut)
 
                     ' Period discounts are collected only in the gross amount pass, keyed by
                     ' header text. The same totals later feed the footers of all three amount
@@ -560,7 +557,7 @@ Public Class GContractRecap
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_AMOUNT_CONTRACTUAL).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
                     Dim countSubset As Double = 0
                     countSubset += reader.Read(CodePeriod, GContractFollowup.ColumnEnum.MontantTotalRemisableIndiv)
                     countSubset += reader.Read(CodePeriod, GContractFollowup.ColumnEnum.MontantTotalRemisableGroup)
@@ -578,26 +575,26 @@ Public Class GContractRecap
         recapSheet.GetRange(RANGE_LAST_AMOUNT_REMISABLE).Copy()
         recapSheet.GetRange(RANGE_LAST_AMOUNT_REMISABLE).Insert(Excel.XlDirection.xlDown)
 
-        Dim recapSheetRangeAmountTurnover = recapSheet.GetRange(RANGE_LAST_AMOUNT_REMISABLE).Offset(-1, 0)
-        recapSheetRangeAmountTurnover.Cells(1).value = Cc.Name.Value
-        recapSheetRangeAmountTurnover.Cells(2).value = Cc.Code.Value
-        recapSheetRangeAmountTurnover.Cells(3).value = Cc.Nationality.Value
-        recapSheetRangeAmountTurnover.Cells(4).value = Cc.CustomerType.Value
+        Dim recapSheetRangeAmountRemisable = recapSheet.GetRange(RANGE_LAST_AMOUNT_REMISABLE).Offset(-1, 0)
+        recapSheetRangeAmountRemisable.Cells(1).value = Cc.Name.Value
+        recapSheetRangeAmountRemisable.Cells(2).value = Cc.Code.Value
+        recapSheetRangeAmountRemisable.Cells(3).value = Cc.Nationality.Value
+        recapSheetRangeAmountRemisable.Cells(4).value = Cc.CustomerType.Value
         If existFollowup Then
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_AMOUNT_REMISABLE).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
                     Dim countSubset As Double = 0
                     countSubset += reader.Read(CodePeriod, GContractFollowup.ColumnEnum.MontantTotalRemisableIndiv)
                     countSubset += reader.Read(CodePeriod, GContractFollowup.ColumnEnum.MontantTotalRemisableGroup)
-                    recapSheetRangeAmountTurnover.Cells(i) = countSubset
+                    recapSheetRangeAmountRemisable.Cells(i) = countSubset
 
                 End If
             Next
-            recapSheetRangeAmountTurnover.Cells(recapSheetRangeAmountTurnover.Count - 1) = reader.Read(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.RemiseTotal)
+            recapSheetRangeAmountRemisable.Cells(recapSheetRangeAmountRemisable.Count - 1) = reader.Read(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.RemiseTotal)
         End If
-        recapSheetRangeAmountTurnover = Nothing
+        recapSheetRangeAmountRemisable = Nothing
 
         'ResumeSimple
         recapSheet = wrkRecap.GetWorkSheet(WorksheetsEnum.ResumeSimple)
@@ -649,11 +646,10 @@ Public Class GContractRecap
             recapSheetRangeDetailSummary.Cells(5).value = reader.Read(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.QuantiteTotalBrut)
             recapSheetRangeDetailSummary.Cells(6).value = reader.Read(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.JourneeTotalBrut)
             recapSheetRangeDetailSummary.Cells(7).value = reader.Read(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.MontantTotalBrut)
-            Dim j As Integer = FIRST_HEADER_COLUMN
             ' Each ColumnEnum value is written at cell value + FIRST_HEADER_COLUMN. A member with
             ' value 10 lands in cell 15. Renumbering ColumnEnum therefore moves these cells.
-            For column As GContractFollowup.ColumnEnum = GContractFollowup.ColumnEnum.MontantStationBrut To CType(102, GContractFollowup.ColumnEnum)
-                recapSheetRangeDetailSummary.Cells(column + j).value = reader.Read(GContractFollowup.RowEnum.Total, column)
+            For column As GContractFollowup.ColumnEnum = GContractFollowup.ColumnEnum.MontantStationBrut To GContractFollowup.ColumnEnum.QuantiteTotalNonContractuel
+                recapSheetRangeDetailSummary.Cells(column + FIRST_HEADER_COLUMN).value = reader.Read(GContractFollowup.RowEnum.Total, column)
             Next
 
         End If
@@ -688,12 +684,10 @@ Public Class GContractRecap
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_QUANTITY).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
                     ' The RowEnum value parsed from the header is the row number in the follow-up
-                    ' sheet. Column 96 takes the slot that the reader variant fills from
-                    ' QuantiteTotalBrut.
-                    Dim countSubset = wshTO.GetRange(CodePeriod, 96)
-                    recapSheetRange.Cells(i) = countSubset
+                    ' sheet, and the ColumnEnum value is the column number.
+                    recapSheetRange.Cells(i) = wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.QuantiteTotalBrut)
                 End If
             Next
         End If
@@ -713,13 +707,13 @@ Public Class GContractRecap
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_QUANTITY_CONTRACTUAL).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
                     Dim countSubset As Double = 0
                     ' CDbl fails on text in these cells, so the follow-up sheet must hold numbers
                     ' or blanks there.
-                    countSubset += CDbl(wshTO.GetRange(CodePeriod, 97).Value)
-                    countSubset += CDbl(wshTO.GetRange(CodePeriod, 98).Value)
-                    countSubset += CDbl(wshTO.GetRange(CodePeriod, 99).Value)
+                    countSubset += CDbl(wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.QuantiteTotalRemisableIndiv).Value)
+                    countSubset += CDbl(wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.QuantiteTotalRemisableGroup).Value)
+                    countSubset += CDbl(wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.QuantiteTotalNonRemisable).Value)
                     recapSheetRangeContractual.Cells(i) = countSubset
                 End If
             Next
@@ -731,24 +725,24 @@ Public Class GContractRecap
         recapSheet.GetRange(RANGE_LAST_QUANTITY_REMISABLE).Copy()
         recapSheet.GetRange(RANGE_LAST_QUANTITY_REMISABLE).Insert(Excel.XlDirection.xlDown)
 
-        Dim recapSheetRangeTurnover = recapSheet.GetRange(RANGE_LAST_QUANTITY_REMISABLE).Offset(-1, 0)
-        recapSheetRangeTurnover.Cells(1).value = Cc.Name.Value
-        recapSheetRangeTurnover.Cells(2).value = Cc.Code.Value
-        recapSheetRangeTurnover.Cells(3).value = Cc.Nationality.Value
-        recapSheetRangeTurnover.Cells(4).value = Cc.CustomerType.Value
+        Dim recapSheetRangeRemisable = recapSheet.GetRange(RANGE_LAST_QUANTITY_REMISABLE).Offset(-1, 0)
+        recapSheetRangeRemisable.Cells(1).value = Cc.Name.Value
+        recapSheetRangeRemisable.Cells(2).value = Cc.Code.Value
+        recapSheetRangeRemisable.Cells(3).value = Cc.Nationality.Value
+        recapSheetRangeRemisable.Cells(4).value = Cc.CustomerType.Value
         If existTO Then
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_QUANTITY_REMISABLE).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
                     Dim countSubset As Double = 0
-                    countSubset += CDbl(wshTO.GetRange(CodePeriod, 97).Value)
-                    countSubset += CDbl(wshTO.GetRange(CodePeriod, 98).Value)
-                    recapSheetRangeTurnover.Cells(i) = countSubset
+                    countSubset += CDbl(wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.QuantiteTotalRemisableIndiv).Value)
+                    countSubset += CDbl(wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.QuantiteTotalRemisableGroup).Value)
+                    recapSheetRangeRemisable.Cells(i) = countSubset
                 End If
             Next
         End If
-        recapSheetRangeTurnover = Nothing
+        recapSheetRangeRemisable = Nothing
 
         'JourneeBrut
         recapSheet = wrkRecap.GetWorkSheet(WorksheetsEnum.JourneeBrut)
@@ -764,9 +758,8 @@ Public Class GContractRecap
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_DAY).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
-                    Dim countSubset = wshTO.GetRange(CodePeriod, 68)
-                    recapSheetRange.Cells(i) = countSubset
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    recapSheetRange.Cells(i) = wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.JourneeTotalBrut)
                 End If
             Next
         End If
@@ -786,11 +779,11 @@ Public Class GContractRecap
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_DAY_CONTRACTUAL).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
                     Dim countSubset As Double = 0
-                    countSubset += CDbl(wshTO.GetRange(CodePeriod, 69).Value)
-                    countSubset += CDbl(wshTO.GetRange(CodePeriod, 70).Value)
-                    countSubset += CDbl(wshTO.GetRange(CodePeriod, 71).Value)
+                    countSubset += CDbl(wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.JourneeTotalRemisableIndiv).Value)
+                    countSubset += CDbl(wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.JourneeTotalRemisableGroup).Value)
+                    countSubset += CDbl(wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.JourneeTotalNonRemisable).Value)
                     recapSheetRangeContractualDay.Cells(i) = countSubset
                 End If
             Next
@@ -802,24 +795,24 @@ Public Class GContractRecap
         recapSheet.GetRange(RANGE_LAST_DAY_REMISABLE).Copy()
         recapSheet.GetRange(RANGE_LAST_DAY_REMISABLE).Insert(Excel.XlDirection.xlDown)
 
-        Dim recapSheetRangeTurnoverDay = recapSheet.GetRange(RANGE_LAST_DAY_REMISABLE).Offset(-1, 0)
-        recapSheetRangeTurnoverDay.Cells(1).value = Cc.Name.Value
-        recapSheetRangeTurnoverDay.Cells(2).value = Cc.Code.Value
-        recapSheetRangeTurnoverDay.Cells(3).value = Cc.Nationality.Value
-        recapSheetRangeTurnoverDay.Cells(4).value = Cc.CustomerType.Value
+        Dim recapSheetRangeRemisableDay = recapSheet.GetRange(RANGE_LAST_DAY_REMISABLE).Offset(-1, 0)
+        recapSheetRangeRemisableDay.Cells(1).value = Cc.Name.Value
+        recapSheetRangeRemisableDay.Cells(2).value = Cc.Code.Value
+        recapSheetRangeRemisableDay.Cells(3).value = Cc.Nationality.Value
+        recapSheetRangeRemisableDay.Cells(4).value = Cc.CustomerType.Value
         If existTO Then
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_DAY_REMISABLE).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
                     Dim countSubset As Double = 0
-                    countSubset += CDbl(wshTO.GetRange(CodePeriod, 69).Value)
-                    countSubset += CDbl(wshTO.GetRange(CodePeriod, 70).Value)
-                    recapSheetRangeTurnoverDay.Cells(i) = countSubset
+                    countSubset += CDbl(wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.JourneeTotalRemisableIndiv).Value)
+                    countSubset += CDbl(wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.JourneeTotalRemisableGroup).Value)
+                    recapSheetRangeRemisableDay.Cells(i) = countSubset
                 End If
             Next
         End If
-        recapSheetRangeTurnoverDay = Nothing
+        recapSheetRangeRemisableDay = Nothing
 
         'MontantBrut
         recapSheet = wrkRecap.GetWorkSheet(WorksheetsEnum.CaBrut)
@@ -835,13 +828,12 @@ Public Class GContractRecap
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_AMOUNT).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
-                    Dim countSubset = wshTO.GetRange(CodePeriod, 25)
-                    recapSheetRangeAmount.Cells(i) = countSubset
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    recapSheetRangeAmount.Cells(i) = wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.MontantTotalBrut)
 
-                    ' Column 34 is the discount that is summed per period into
-                    ' totalPeriodDiscounts, parallel to RemiseTotal in the reader variant.
-                    Dim remise As Double = wshTO.GetRange(CodePeriod, 34).Value
+                    ' RemiseTotal is the discount that is summed per period into
+                    ' totalPeriodDiscounts, as in the reader variant.
+                    Dim remise As Double = wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.RemiseTotal).Value
                     If totalPeriodDiscounts.ContainsKey(tmpHeaderPeriod) Then
                         totalPeriodDiscounts(tmpHeaderPeriod) += remise
                     Else
@@ -849,9 +841,8 @@ Public Class GContractRecap
                     End If
                 End If
             Next
-            ' This is row 62, column 34: the slot the reader variant fills from the Total row's
-            ' RemiseTotal. It is written at Count - 1, as there.
-            recapSheetRangeAmount.Cells(recapSheetRangeAmount.Count - 1) = wshTO.GetRange(62, 34)
+            ' The Total row's RemiseTotal is written at Count - 1, as in the reader variant.
+            recapSheetRangeAmount.Cells(recapSheetRangeAmount.Count - 1) = wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.RemiseTotal)
         End If
         recapSheetRangeAmount = Nothing
 
@@ -869,16 +860,16 @@ Public Class GContractRecap
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_AMOUNT_CONTRACTUAL).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
                     Dim countSubset As Double = 0
-                    countSubset += CDbl(wshTO.GetRange(CodePeriod, 26).Value)
-                    countSubset += CDbl(wshTO.GetRange(CodePeriod, 27).Value)
-                    countSubset += CDbl(wshTO.GetRange(CodePeriod, 28).Value)
+                    countSubset += CDbl(wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.MontantTotalRemisableIndiv).Value)
+                    countSubset += CDbl(wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.MontantTotalRemisableGroup).Value)
+                    countSubset += CDbl(wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.MontantTotalNonRemisable).Value)
                     recapSheetRangeAmountContractual.Cells(i) = countSubset
 
                 End If
             Next
-            recapSheetRangeAmountContractual.Cells(recapSheetRangeAmountContractual.Count - 1) = wshTO.GetRange(62, 34)
+            recapSheetRangeAmountContractual.Cells(recapSheetRangeAmountContractual.Count - 1) = wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.RemiseTotal)
         End If
         recapSheetRangeAmountContractual = Nothing
 
@@ -887,26 +878,26 @@ Public Class GContractRecap
         recapSheet.GetRange(RANGE_LAST_AMOUNT_REMISABLE).Copy()
         recapSheet.GetRange(RANGE_LAST_AMOUNT_REMISABLE).Insert(Excel.XlDirection.xlDown)
 
-        Dim recapSheetRangeAmountTurnover = recapSheet.GetRange(RANGE_LAST_AMOUNT_REMISABLE).Offset(-1, 0)
-        recapSheetRangeAmountTurnover.Cells(1).value = Cc.Name.Value
-        recapSheetRangeAmountTurnover.Cells(2).value = Cc.Code.Value
-        recapSheetRangeAmountTurnover.Cells(3).value = Cc.Nationality.Value
-        recapSheetRangeAmountTurnover.Cells(4).value = Cc.CustomerType.Value
+        Dim recapSheetRangeAmountRemisable = recapSheet.GetRange(RANGE_LAST_AMOUNT_REMISABLE).Offset(-1, 0)
+        recapSheetRangeAmountRemisable.Cells(1).value = Cc.Name.Value
+        recapSheetRangeAmountRemisable.Cells(2).value = Cc.Code.Value
+        recapSheetRangeAmountRemisable.Cells(3).value = Cc.Nationality.Value
+        recapSheetRangeAmountRemisable.Cells(4).value = Cc.CustomerType.Value
         If existTO Then
             For i As Integer = FIRST_HEADER_COLUMN To LAST_HEADER_COLUMN
                 Dim tmpHeaderPeriod As String = recapSheet.GetRange(RANGE_HEADER_AMOUNT_REMISABLE).Cells(i).Value
                 If [Enum].IsDefined(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod) Then
-                    Dim CodePeriod As Integer = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
+                    Dim CodePeriod As GContractFollowup.RowEnum = DirectCast([Enum].Parse(GetType(GContractFollowup.RowEnum), tmpHeaderPeriod), GContractFollowup.RowEnum)
                     Dim countSubset As Double = 0
-                    countSubset += CDbl(wshTO.GetRange(CodePeriod, 26).Value)
-                    countSubset += CDbl(wshTO.GetRange(CodePeriod, 27).Value)
-                    recapSheetRangeAmountTurnover.Cells(i) = countSubset
+                    countSubset += CDbl(wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.MontantTotalRemisableIndiv).Value)
+                    countSubset += CDbl(wshTO.GetRange(CodePeriod, GContractFollowup.ColumnEnum.MontantTotalRemisableGroup).Value)
+                    recapSheetRangeAmountRemisable.Cells(i) = countSubset
 
                 End If
             Next
-            recapSheetRangeAmountTurnover.Cells(recapSheetRangeAmountTurnover.Count - 1) = wshTO.GetRange(62, 34)
+            recapSheetRangeAmountRemisable.Cells(recapSheetRangeAmountRemisable.Count - 1) = wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.RemiseTotal)
         End If
-        recapSheetRangeAmountTurnover = Nothing
+        recapSheetRangeAmountRemisable = Nothing
 
         'ResumeSimple
         recapSheet = wrkRecap.GetWorkSheet(WorksheetsEnum.ResumeSimple)
@@ -920,24 +911,24 @@ Public Class GContractRecap
         recapSheetRangeSummary.Cells(4).value = Cc.CustomerType.Value
         If existTO Then
 
-            recapSheetRangeSummary.Cells(5).value = wshTO.GetRange(62, 96).Value
-            recapSheetRangeSummary.Cells(6).value = wshTO.GetRange(62, 68).Value
-            recapSheetRangeSummary.Cells(7).value = wshTO.GetRange(62, 25).Value
+            recapSheetRangeSummary.Cells(5).value = wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.QuantiteTotalBrut).Value
+            recapSheetRangeSummary.Cells(6).value = wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.JourneeTotalBrut).Value
+            recapSheetRangeSummary.Cells(7).value = wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.MontantTotalBrut).Value
 
-            Dim montantStation As Double = CDbl(wshTO.GetRange(62, 5).Value) + CDbl(wshTO.GetRange(62, 6).Value)
+            Dim montantStation As Double = CDbl(wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.MontantStationRemisableIndiv).Value) + CDbl(wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.MontantStationRemisableGroup).Value)
             recapSheetRangeSummary.Cells(9).value = montantStation
-            Dim montantVallee As Double = CDbl(wshTO.GetRange(62, 12).Value) + CDbl(wshTO.GetRange(62, 13).Value)
+            Dim montantVallee As Double = CDbl(wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.MontantValleeRemisableIndiv).Value) + CDbl(wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.MontantValleeRemisableGroup).Value)
             recapSheetRangeSummary.Cells(10).value = montantVallee
-            Dim montantTroisVallees As Double = CDbl(wshTO.GetRange(62, 19).Value) + CDbl(wshTO.GetRange(62, 20).Value)
+            Dim montantTroisVallees As Double = CDbl(wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.MontantTroisValleesRemisableIndiv).Value) + CDbl(wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.MontantTroisValleesRemisableGroup).Value)
             recapSheetRangeSummary.Cells(11).value = montantTroisVallees
 
             'Remise
-            recapSheetRangeSummary.Cells(13).value = wshTO.GetRange(62, 37).Value
-            recapSheetRangeSummary.Cells(14).value = wshTO.GetRange(62, 40).Value
-            recapSheetRangeSummary.Cells(15).value = wshTO.GetRange(62, 43).Value
+            recapSheetRangeSummary.Cells(13).value = wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.RemiseStationTotal).Value
+            recapSheetRangeSummary.Cells(14).value = wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.RemiseValleeTotal).Value
+            recapSheetRangeSummary.Cells(15).value = wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.RemiseTroisValleesTotal).Value
 
-            recapSheetRangeSummary.Cells(17).value = wshTO.GetRange(62, 44).Value
-            recapSheetRangeSummary.Cells(18).value = wshTO.GetRange(62, 45).Value
+            recapSheetRangeSummary.Cells(17).value = wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.ReferenceMontant).Value
+            recapSheetRangeSummary.Cells(18).value = wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.ReferenceMontantNet).Value
 
         End If
         recapSheetRangeSummary = Nothing
@@ -953,14 +944,13 @@ Public Class GContractRecap
         recapSheetRangeDetailSummary.Cells(3).value = Cc.Nationality.Value
         recapSheetRangeDetailSummary.Cells(4).value = Cc.CustomerType.Value
         If existTO Then
-            recapSheetRangeDetailSummary.Cells(5).value = wshTO.GetRange(62, 96).Value
-            recapSheetRangeDetailSummary.Cells(6).value = wshTO.GetRange(62, 68).Value
-            recapSheetRangeDetailSummary.Cells(7).value = wshTO.GetRange(62, 25).Value
-            Dim j As Integer = FIRST_HEADER_COLUMN
-            For column As GContractFollowup.ColumnEnum = GContractFollowup.ColumnEnum.MontantStationBrut To CType(102, GContractFollowup.ColumnEnum)
+            recapSheetRangeDetailSummary.Cells(5).value = wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.QuantiteTotalBrut).Value
+            recapSheetRangeDetailSummary.Cells(6).value = wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.JourneeTotalBrut).Value
+            recapSheetRangeDetailSummary.Cells(7).value = wshTO.GetRange(GContractFollowup.RowEnum.Total, GContractFollowup.ColumnEnum.MontantTotalBrut).Value
+            For column As GContractFollowup.ColumnEnum = GContractFollowup.ColumnEnum.MontantStationBrut To GContractFollowup.ColumnEnum.QuantiteTotalNonContractuel
                 ' ColumnEnum values are used directly as column numbers of the follow-up sheet, in
                 ' the same way that RowEnum values are used as row numbers.
-                recapSheetRangeDetailSummary.Cells(column + j).value = wshTO.GetRange(62, column).Value
+                recapSheetRangeDetailSummary.Cells(column + FIRST_HEADER_COLUMN).value = wshTO.GetRange(62, column).Value
             Next
         End If
         recapSheetRangeDetailSummary = Nothing
@@ -1052,7 +1042,7 @@ Public Class GContractRecap
 
             Dim TaxRate As New GBDouble
             Dim AdjLabel As String
-            Dim imax As Short
+            Dim summaryRow As Short
             Dim Cc As String
             Dim MontantAdj As Double
             Dim ok As Boolean
@@ -1077,13 +1067,13 @@ Public Class GContractRecap
             Dim recapWorkBook As ExcelWorkBook = ExcelApplication.Instance.OpenWorkBook(PathToolkit.Instance.RecapPath)
             If ok Then
                 ' The simple summary rows are read from row 8, with the customer code in column 3.
-                imax = 8
-                Cc = recapWorkBook.GetWorkSheet(WorksheetsEnum.ResumeSimple).GetRange(imax, 3).Value
+                summaryRow = 8
+                Cc = recapWorkBook.GetWorkSheet(WorksheetsEnum.ResumeSimple).GetRange(summaryRow, 3).Value
                 ' Rows are scanned from row 8 until the first empty code cell, so a blank row
                 ' stops the scan even if rows follow it.
                 Do While Cc <> ""
                     If ccList.ExistItem(Cc) Then
-                        MontantAdj = recapWorkBook.GetWorkSheet(WorksheetsEnum.ResumeSimple).GetRange(imax, 13).Value
+                        MontantAdj = recapWorkBook.GetWorkSheet(WorksheetsEnum.ResumeSimple).GetRange(summaryRow, 13).Value
                         If MontantAdj <> 0 Then
                             AdjOperation.CompanyCode.Value = GICSI.Company.Code.Value
                             AdjOperation.ContractCustomerCode.Value = Cc
@@ -1104,8 +1094,8 @@ Public Class GContractRecap
                             If ok Then nbAdj += 1
                         End If
                     End If
-                    imax += 1
-                    Cc = recapWorkBook.GetWorkSheet(WorksheetsEnum.ResumeSimple).GetRange(imax, 3).Value
+                    summaryRow += 1
+                    Cc = recapWorkBook.GetWorkSheet(WorksheetsEnum.ResumeSimple).GetRange(summaryRow, 3).Value
                 Loop
                 recapWorkBook.Close()
             End If
