@@ -483,8 +483,8 @@ Public Class GContractFollowup
     Private Function GetSectorResultItem(ByVal myResult As GMDBResultSet) As SectorResultItem
 
         Dim Item As New SectorResultItem
-        Dim pgCode As GBString = New GBString(GBString.ConvertFromSQL((myResult.rdoColumns("PriceGroupCode").Value)))
-        Dim tckCode As GBString = New GBString(GBString.ConvertFromSQL((myResult.rdoColumns("TicketCode").Value)))
+        Dim pgCode As GBString = New GBString(GBString.ConvertFromSQL(myResult.rdoColumns("PriceGroupCode").Value))
+        Dim tckCode As GBString = New GBString(GBString.ConvertFromSQL(myResult.rdoColumns("TicketCode").Value))
         Dim minUnit As Short = myResult.rdoColumns("TicketMinUnit").Value
         Dim startValidityDate As New GBDate(CType(myResult.rdoColumns("StartValidityDate").Value, Date))
         Dim nbr As Integer = myResult.rdoColumns("TQuantity").Value

@@ -65,8 +65,6 @@ Class GGICConfig
     GD.FindCalendar(Calendar.CompanyCode, Calendar.Code, GData.GDeclaration.ECalendarType.ECLDTCashier, Calendar)
     GD.FindTax(Tax.CompanyCode, Tax.Code, Tax)
 
-    GD = Nothing
-
   End Sub
 
   Public Function Save(GCommit As Boolean) As Boolean
@@ -243,9 +241,7 @@ Class GGICConfig
   End Sub
 
   Private Function GetFieldList() As String
-    Dim Result As String
-    Result = "CompanyCode,Sector1_CompanyCode,Sector1_Code,Sector2_CompanyCode,Sector2_Code,Sector3_CompanyCode,Sector3_Code,Tax_CompanyCode,Tax_Code,Calendar_CompanyCode,Calendar_Code,IgnoreMinValues"
-    GetFieldList = Result
+    Return "CompanyCode,Sector1_CompanyCode,Sector1_Code,Sector2_CompanyCode,Sector2_Code,Sector3_CompanyCode,Sector3_Code,Tax_CompanyCode,Tax_Code,Calendar_CompanyCode,Calendar_Code,IgnoreMinValues"
   End Function
 
   Private Sub InitWithResult(result As GMDBResultSet)

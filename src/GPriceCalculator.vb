@@ -40,8 +40,6 @@ Public MustInherit Class GPriceCalculator
         Dim LUnitP As New GBasic.GBDouble
         Dim BOk As Boolean = True
         Dim findProrataPrice As Boolean
-        Dim CPtr As New GData.GCurrency
-        Dim withProrataPrice As Boolean
 
     'INITIALISE    
     P.Value = 0
@@ -96,10 +94,9 @@ Public MustInherit Class GPriceCalculator
                                         ByVal NbMinUnit As Short, ByVal NbUnit As Short, ByVal TCurrency_Code As GBasic.GBString, _
                                         ByVal DateValidity As GBasic.GBDate, ByRef P As GBasic.GBDouble, ByVal ParamPriceGroup As Boolean, ByVal dataProvider As IPriceDataProvider) As Boolean
 
-        Dim BasicPriceGroup As New GData.GPriceGroup
         Dim BOk As Boolean, BMinUnit As Boolean
         Dim LocalPriceGroup As GData.GPriceGroup
-        Dim LP As New GData.GPrice, LC As New GData.GCurrency
+        Dim LP As New GData.GPrice
         Dim BLinkTicketGroup As Boolean = True
         Dim ProrataAppliedOnMoreUnit As Boolean
 
@@ -148,7 +145,7 @@ Public MustInherit Class GPriceCalculator
                     P.Value = LP.Price.Value * NbUnit / NbMinUnit
                     ProrataAppliedOnMoreUnit = True
                 Else
-                    P.Value = LP.Price.Value + CShort(NbUnit - NbMinUnit) * LP.MoreUnitPrice.Value
+                    P.Value = LP.Price.Value + (NbUnit - NbMinUnit) * LP.MoreUnitPrice.Value
                 End If
             Else
                 P.Value = LP.Price.Value * NbUnit / NbMinUnit
@@ -163,7 +160,7 @@ Public MustInherit Class GPriceCalculator
             ' caller still only sees False.
             GDataGDGlobal_definst.GD.Error.InitWithString("Le prix n'a pas été trouvé", GBasic.GDeclaration.EErrorLevel.ErrorSimple, "GMPrice", "FindPriceWithDate", _
         PriceGroup.CompanyCode.Value & " " & PriceGroup.Code.Value & " " & _
-        Ticket.Code.Value & " " & CType(Ticket.MinUnit, String), " ")
+        Ticket.Code.Value & " " & Ticket.MinUnit, " ")
         End If
 
         FindBasicTicketPrice = BOk

@@ -15,7 +15,7 @@ Friend Class GroupTicketProxy
             Dim tickets = New HashSet(Of String)
             ' The set is registered before any query. A group with no Group_Type or Group_Code, or
             ' a failed query, leaves an empty set that is not reloaded.
-            _index(priceGroupIdentifier.ToString) = tickets
+            _index(priceGroupIdentifier) = tickets
 
             If String.IsNullOrEmpty(priceGroup.Group_Type.Value) Then Return
             If String.IsNullOrEmpty(priceGroup.Group_Code.Value) Then Return
@@ -53,15 +53,15 @@ Friend Class GroupTicketProxy
     End Sub
     Public Function IsLinkTicketGroup(priceGroup As GData.GPriceGroup, ticketCode As GBasic.GBString, ticketUnit As Short) As Boolean
 
-        Dim k = New GCodeAndCompany(priceGroup.Code.Value, priceGroup.CompanyCode.Value).ToString()
+        Dim priceGroupIdentifier = New GCodeAndCompany(priceGroup.Code.Value, priceGroup.CompanyCode.Value).ToString()
         ' Loads the group's links on the first check for it.
-        If Not _index.ContainsKey(k) Then Initialize(priceGroup)
+        If Not _index.ContainsKey(priceGroupIdentifier) Then Initialize(priceGroup)
 
-        Dim tickets As HashSet(Of String) = _index(k)
+        Dim tickets As HashSet(Of String) = _index(priceGroupIdentifier)
 
         If tickets Is Nothing Then Return False
-        Dim ticket_k = New GTicketCodeUsage(priceGroup.CompanyCode.Value, ticketCode.Value, ticketUnit).ToString()
-        Return tickets.Contains(ticket_k)
+        Dim ticketIdentifier = New GTicketCodeUsage(priceGroup.CompanyCode.Value, ticketCode.Value, ticketUnit).ToString()
+        Return tickets.Contains(ticketIdentifier)
 
     End Function
 End Class

@@ -54,9 +54,9 @@ Friend Class PriceProxy
             price.MoreUnitPrice.SQLToVB(rs.rdoColumns("MoreUnitPrice").Value)
             discount.SQLToVB(rs.rdoColumns("DiscountPrice").Value)
             ' A zero discount stays null, so the calculator applies no discount for it.
-            If Not discount.DoubleIsNull And discount.Value <> 0 Then price.DiscountPrice.Value = CDbl(discount.Value)
+            If Not discount.DoubleIsNull And discount.Value <> 0 Then price.DiscountPrice.Value = discount.Value
             discount.SQLToVB(rs.rdoColumns("DiscountMoreUnitPrice").Value)
-            If Not discount.DoubleIsNull And discount.Value <> 0 Then price.DiscountMoreUnitPrice.Value = CDbl(discount.Value)
+            If Not discount.DoubleIsNull And discount.Value <> 0 Then price.DiscountMoreUnitPrice.Value = discount.Value
 
             price.InsertDate.SQLToVB(rs.rdoColumns("InsertDate").Value)
             price.UpdateDate.SQLToVB(rs.rdoColumns("UpdateDate").Value)
@@ -67,9 +67,9 @@ Friend Class PriceProxy
             Dim currencyIdentifier = New GCodeAndCompany(price.TCurrency_Code.Value, price.TCurrency_CompanyCode.Value)
             ' This key must be built the same way as in GetPrice. If two rows share a key, the
             ' last one read wins.
-            Dim k = FormatId(ticketIdentifier, periodTypeIdentifier, currencyIdentifier)
+            Dim priceKey = FormatId(ticketIdentifier, periodTypeIdentifier, currencyIdentifier)
 
-            prices(k) = price
+            prices(priceKey) = price
 
             rs.MoveNext()
 

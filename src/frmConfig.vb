@@ -4,8 +4,7 @@ Friend Class frmConfig
     Inherits System.Windows.Forms.Form
 
     ''' <summary>
-    ''' The values 0, 7 and 12 match the literal message indices passed to FindMessage in
-    ''' LoadMessage.
+    ''' Message ids of the frmConfig domain in the message file.
     ''' </summary>
     Private Enum EfrmConfig
         Etitle = 0
@@ -66,11 +65,11 @@ Friend Class frmConfig
         loadGCombos()
         loadB2BTypeList()
 
-            GCmbSector1.Text = CStr(GGlobal.LORVOTROConfig.Sector1.Code.Value)
-            GCmbSector2.Text = CStr(GGlobal.LORVOTROConfig.Sector2.Code.Value)
-            GCmbSector3.Text = CStr(GGlobal.LORVOTROConfig.Sector3.Code.Value)
-            GCmbPublicPriceGroup.Text = CStr(GGlobal.LORVOTROConfig.PublicPriceGroup.Code.Value)
-            If Not GGlobal.LORVOTROConfig.OutContractGroup Is Nothing Then GCmbOutContract.Text = CStr(GGlobal.LORVOTROConfig.OutContractGroup.Code.Value)
+            GCmbSector1.Text = GGlobal.LORVOTROConfig.Sector1.Code.Value
+            GCmbSector2.Text = GGlobal.LORVOTROConfig.Sector2.Code.Value
+            GCmbSector3.Text = GGlobal.LORVOTROConfig.Sector3.Code.Value
+            GCmbPublicPriceGroup.Text = GGlobal.LORVOTROConfig.PublicPriceGroup.Code.Value
+            If Not GGlobal.LORVOTROConfig.OutContractGroup Is Nothing Then GCmbOutContract.Text = GGlobal.LORVOTROConfig.OutContractGroup.Code.Value
             chkIgnoreMinValues.Checked = GGlobal.LORVOTROConfig.IgnoreMinValues.Value
 
             ' Sectors stay editable only while both the company directory and the company model
@@ -81,9 +80,9 @@ Friend Class frmConfig
             GCmbSector3.GEnabled = sectorUpdateControl
 
 
-            GcmbAdjustTax.Text = CStr(GGlobal.LORVOTROConfig.Tax.Code.Value)
-            GCmbCalendar.Text = CStr(GGlobal.LORVOTROConfig.Calendar.Code.Value)
-            If Not GGlobal.LORVOTROConfig.OutContractGroup Is Nothing Then GCmbOutContract.Text = CStr(GGlobal.LORVOTROConfig.OutContractGroup.Code.Value)
+            GcmbAdjustTax.Text = GGlobal.LORVOTROConfig.Tax.Code.Value
+            GCmbCalendar.Text = GGlobal.LORVOTROConfig.Calendar.Code.Value
+            If Not GGlobal.LORVOTROConfig.OutContractGroup Is Nothing Then GCmbOutContract.Text = GGlobal.LORVOTROConfig.OutContractGroup.Code.Value
             ' frmConfig_Load sets Modify to False again once ShowDialog runs.
             Modify = False
 
@@ -130,9 +129,9 @@ Friend Class frmConfig
 
     Private Sub LoadMessage()
 
-		Me.Text = GGlobal.MMessage.FindMessage(1, 0)
-        fraSectorAdjust.Text = GGlobal.MMessage.FindMessage(1, 7)
-        lblSectorAdjTax.Text = GGlobal.MMessage.FindMessage(1, 12)
+		Me.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGICSDomain.EGICSDfrmConfig, EfrmConfig.Etitle)
+        fraSectorAdjust.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGICSDomain.EGICSDfrmConfig, EfrmConfig.EfraSectorAdjust)
+        lblSectorAdjTax.Text = GGlobal.MMessage.FindMessage(GDeclaration.EGICSDomain.EGICSDfrmConfig, EfrmConfig.ElblSectorAdjTax)
         lblSector1.Text = "Secteur Station :"
         lblSector2.Text = "Secteur Vallée :"
         lblSector3.Text = "Secteur 3 Vallées :"

@@ -113,8 +113,8 @@ Partial Public Class frmSectorList
         If GGlobal.LORVOTROConfig.CCTypeList.Count <> 0 Then
             '
             If UpgradeSupport.GDataGDGlobal_definst.GD.ExecuteQueryWithResult(MakeQuery(), RS, NbLine) = False Then Exit Sub
-            ' The second dimension 0 to 3 must match NBCOL and the column constants.
-            X.Redim(0, NbLine - 1, 0, 3)
+            ' The second dimension holds the NBCOL columns of the column constants.
+            X.Redim(0, NbLine - 1, 0, NBCOL - 1)
             '
             Dim W As Short
             ' W is a Short, so the loop covers at most 32,767 rows.
@@ -260,8 +260,8 @@ Partial Public Class frmSectorList
         Return False
       Else
         Dim I As Integer
-        Dim DeclarationID As GBasic.GBString
-        Dim LapSuie As Date = Date.Now()
+        Dim customerCode As GBasic.GBString
+        Dim start As Date = Date.Now()
         '
         '
         ' Fill all follow-up sheets
@@ -277,29 +277,29 @@ Partial Public Class frmSectorList
         ' Sélection des suivis
         '
         For Each I In MyList.SelBookmarks
-            Dim nowF As Date = Date.Now()
-            DeclarationID = New GBasic.GBString(List.Columns(CCODE).CellText(I))
+            Dim timeStart As Date = Date.Now()
+            customerCode = New GBasic.GBString(List.Columns(CCODE).CellText(I))
             GGlobal.LogInfo(New String("-"c, 30))
-            GGlobal.LogInfo(String.Format("Start Fill TO Sheet {0}", DeclarationID.Value))
+            GGlobal.LogInfo(String.Format("Start Fill TO Sheet {0}", customerCode.Value))
             GGlobal.LogInfo(New String("-"c, 30))
             '
             ' Fill TO sheets
             '
-            CF = New GContractFollowup(DeclarationID)
+            CF = New GContractFollowup(customerCode)
             '
             PrintStatus(List.Columns(CLABEL).CellText(I))
             bOK = CF.FillSheet()
             '
             ' Log execution time
             '
-            GGlobal.LogInfo(String.Format("-- End Fill Sheet {0} ({1})", DeclarationID.Value, Date.Now() - nowF))
+            GGlobal.LogInfo(String.Format("-- End Fill Sheet {0} ({1})", customerCode.Value, Date.Now() - timeStart))
             If bOK = False Then Exit For
         Next
         ' Excel is quit after the loop even when a sheet failed, because the loop ends with Exit
         ' For rather than Return.
         ExcelApplication.Instance.QuitApplication()
         '
-        GGlobal.LogInfo(String.Format("== End Fill TO Sheets - {0} items ({1})", MyList.SelBookmarks.Count, Date.Now() - LapSuie))
+        GGlobal.LogInfo(String.Format("== End Fill TO Sheets - {0} items ({1})", MyList.SelBookmarks.Count, Date.Now() - start))
         Return bOK
         '
       End If
@@ -378,9 +378,9 @@ Partial Public Class frmSectorList
     Private Sub cmdAdjust_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdAdjust.Click
         Dim Item As Object
         Dim codeClient As GBasic.GBString
-        Dim rep As GContractRecap
+        Dim recap As GContractRecap
         Dim customerList As New GBasic.GCollectionGBString
-        Dim adjus As Short
+        Dim nbAdj As Short
         Dim s As String
         Dim bOK As Boolean = True
         Dim Cancel As New GBasic.GBBoolean
@@ -396,7 +396,7 @@ Partial Public Class frmSectorList
             If Cancel.Value Then Exit Sub
             '
             Cursor() = System.Windows.Forms.Cursors.WaitCursor
-            rep = New GContractRecap
+            recap = New GContractRecap
             For Each Item In MyList.SelBookmarks
                 codeClient = New GBasic.GBString()
                 codeClient.Value = Trim(List.Columns.Item(CCODE).CellText(Item))
@@ -404,14 +404,14 @@ Partial Public Class frmSectorList
                 customerList.Add(codeClient, codeClient.Value)
             Next
             '
-            bOK = rep.MakeAdjustements(customerList, accountingDate, adjus)
+            bOK = recap.MakeAdjustements(customerList, accountingDate, nbAdj)
             Cursor() = System.Windows.Forms.Cursors.Default
             '
             If bOK Then
                 ' For example, 2 adjustments for 5 customers give "Régularisations ajoutées :
-                ' 2/5"; no count is added when adjus is 0.
-                s = IIf(adjus = 0, "Aucune régularisation n'a été ajoutée", "Régularisations ajoutées")
-                If adjus > 0 Then s = s & " : " & adjus & "/" & customerList.Count
+                ' 2/5"; no count is added when nbAdj is 0.
+                s = IIf(nbAdj = 0, "Aucune régularisation n'a été ajoutée", "Régularisations ajoutées")
+                If nbAdj > 0 Then s = s & " : " & nbAdj & "/" & customerList.Count
                 MsgBox("Le calcul des avoirs est terminé." & vbCrLf & s, MsgBoxStyle.Information, "Calcul des avoirs")
             End If
         End If
@@ -455,12 +455,10 @@ Partial Public Class frmSectorList
             '
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
             ExcelApplication.Instance.OpenApplication()
-            Dim nb As Integer = 0
             For Each I In MyList.SelBookmarks
                 Dim follow As New GContractFollowup(New GBasic.GBString(List.Columns.Item(CCODE).CellText(I)))
                 bOK = follow.PrintSheet()
                 If bOK = False Then Exit For
-                nb += 1
             Next I
             '
             System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.Default
