@@ -292,11 +292,11 @@ Public Class GContractFollowup
 
                 rideSalePGList = New GCollectionGCodeAndCompany
                 Contract.GetSalePriceGroupeList(SalePGList)
-                For Each pgcomc As GCodeAndCompany In SalePGList
+                For Each salePriceGroup As GCodeAndCompany In SalePGList
                     ' Only sale price groups that have a valorisation price group are kept for
                     ' the filter.
-                    If Contract.ValorisationPriceGroup(New GBString(pgcomc.CompanyCode), New GBString(pgcomc.Code)) IsNot Nothing Then
-                        rideSalePGList.Add(pgcomc, Nothing, Nothing, Nothing)
+                    If Contract.ValorisationPriceGroup(New GBString(salePriceGroup.CompanyCode), New GBString(salePriceGroup.Code)) IsNot Nothing Then
+                        rideSalePGList.Add(salePriceGroup, Nothing, Nothing, Nothing)
                     End If
                 Next
 

@@ -224,12 +224,11 @@ Public Class Proxy
     Dim sSQL As String
     Dim rs As GBasic.GMDBResultSet = Nothing
     Dim RefUnit As GBasic.GBDouble
-    Dim TicketCode As GBasic.GBString, MinUnit As Integer, countTicket As GBasic.GBString
+    Dim TicketCode As GBasic.GBString, MinUnit As Integer
 
     Dim bRet As Boolean = True
 
     RefUnit = New GBasic.GBDouble
-    countTicket = New GBasic.GBString
 
     sSQL = "SELECT T.CompanyCode, T.Code, T.MinUnit, U.NumberOfRefUnit"
     sSQL = sSQL & " FROM Unit as U, Ticket as T"

@@ -472,7 +472,7 @@ Public Class PathToolkit
     ''' <summary>
     ''' Indique si le dossier du secteur contient des fichiers "*.xls"
     ''' </summary>
-    Public Function IsCompanyDirectoryEmpty() As Boolean
+    Public Function CompanyDirectoryHasXls() As Boolean
         ' Returns True only when the sector folder exists and holds at least one .xls file. A
         ' missing folder or one with no .xls file gives False.
         Return System.IO.Directory.Exists(Me.CompanyDirectory) AndAlso System.IO.Directory.GetFiles(Me.CompanyDirectory, "*.xls").Length > 0
@@ -481,8 +481,8 @@ Public Class PathToolkit
     ''' <summary>
     ''' Indique si le dossier de modèles du secteur contient des fichiers "*.xls"
     ''' </summary>
-    Public Function IsCompanyModelDirectoryEmpty() As Boolean
-        ' Same rule as IsCompanyDirectoryEmpty, applied to the sector model folder.
+    Public Function CompanyModelDirectoryHasXls() As Boolean
+        ' Same rule as CompanyDirectoryHasXls, applied to the sector model folder.
         Return System.IO.Directory.Exists(PathToolkit.Instance().CompanyModelDirectory) AndAlso
             System.IO.Directory.GetFiles(PathToolkit.Instance().CompanyModelDirectory, "*.xls").Length > 0
     End Function

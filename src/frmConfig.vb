@@ -74,7 +74,7 @@ Friend Class frmConfig
 
             ' Sectors stay editable only while both the company directory and the company model
             ' directory are empty.
-            Dim sectorUpdateControl As Boolean = Not PathToolkit.Instance().IsCompanyDirectoryEmpty() And Not PathToolkit.Instance().IsCompanyModelDirectoryEmpty()
+            Dim sectorUpdateControl As Boolean = Not PathToolkit.Instance().CompanyDirectoryHasXls() And Not PathToolkit.Instance().CompanyModelDirectoryHasXls()
             GCmbSector1.GEnabled = sectorUpdateControl
             GCmbSector2.GEnabled = sectorUpdateControl
             GCmbSector3.GEnabled = sectorUpdateControl

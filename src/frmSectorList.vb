@@ -2,7 +2,7 @@ Option Strict Off
 Option Explicit On
 
 Partial Public Class frmSectorList
-    Private X As New GUI.GXArray
+    Private ListArray As New GUI.GXArray
     Private MyList As New GUI.GTDBGrid
     Private CurRow As String
     '
@@ -114,19 +114,19 @@ Partial Public Class frmSectorList
             '
             If UpgradeSupport.GDataGDGlobal_definst.GD.ExecuteQueryWithResult(MakeQuery(), RS, NbLine) = False Then Exit Sub
             ' The second dimension holds the NBCOL columns of the column constants.
-            X.Redim(0, NbLine - 1, 0, NBCOL - 1)
+            ListArray.Redim(0, NbLine - 1, 0, NBCOL - 1)
             '
             Dim W As Short
             ' W is a Short, so the loop covers at most 32,767 rows.
             For W = 0 To NbLine - 1
                 Nat.SQLToVB(RS.rdoColumns("Nationality").Value)
-                X.Value(W, CCODE) = Trim(CStr(RS.rdoColumns("Code").Value))
-                X.Value(W, CB2BTYPE) = Trim(CStr(RS.rdoColumns("CustomerType").Value))
-                X.Value(W, CLABEL) = Trim(CStr(RS.rdoColumns("Name").Value))
-                X.Value(W, CNAT) = Nat.Value
+                ListArray.Value(W, CCODE) = Trim(CStr(RS.rdoColumns("Code").Value))
+                ListArray.Value(W, CB2BTYPE) = Trim(CStr(RS.rdoColumns("CustomerType").Value))
+                ListArray.Value(W, CLABEL) = Trim(CStr(RS.rdoColumns("Name").Value))
+                ListArray.Value(W, CNAT) = Nat.Value
                 RS.MoveNext()
             Next
-            X.BindToGrid(List)
+            ListArray.BindToGrid(List)
             ' The row count is set after binding, and the selection logic compares against it.
             MyList.RowCount = NbLine
         End If
