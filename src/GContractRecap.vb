@@ -950,7 +950,7 @@ Public Class GContractRecap
             For column As GContractFollowup.ColumnEnum = GContractFollowup.ColumnEnum.MontantStationBrut To GContractFollowup.ColumnEnum.QuantiteTotalNonContractuel
                 ' ColumnEnum values are used directly as column numbers of the follow-up sheet, in
                 ' the same way that RowEnum values are used as row numbers.
-                recapSheetRangeDetailSummary.Cells(column + FIRST_HEADER_COLUMN).value = wshTO.GetRange(62, column).Value
+                recapSheetRangeDetailSummary.Cells(column + FIRST_HEADER_COLUMN).value = wshTO.GetRange(GContractFollowup.RowEnum.Total, column).Value
             Next
         End If
         recapSheetRangeDetailSummary = Nothing
